@@ -1,0 +1,2 @@
+Public Class Form16
+End Class
