@@ -1,0 +1,55 @@
+Imports System.Drawing.Printing
+Imports System.Reflection
+''' <summary>
+''' Drives the forms as a user does: finds a control by name, clicks it, and measures what a
+''' picture shows.
+''' </summary>
+Public Module UI
+    Public Function Ctl(f As Form, name As String) As Control
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    Public Sub Click(f As Form, name As String)
+        Dim c = Ctl(f, name)
+        If TypeOf c Is Button Then
+            CType(c, Button).PerformClick()
+        ElseIf TypeOf c Is RadioButton Then
+            CType(c, RadioButton).Checked = True
+        Else
+            GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        End If
+    End Sub
+
+    ''' <summary>Dark pixels of an image, counted on every third pixel of every third row.</summary>
+    Public Function Ink(img As Image) As Integer
+        Dim b As New Bitmap(img)
+        Dim n = 0
+        For y = 0 To b.Height - 1 Step 3
+            For x = 0 To b.Width - 1 Step 3
+                If b.GetPixel(x, y).GetBrightness() < 0.5 Then n += 1
+            Next
+        Next
+        Return n
+    End Function
+
+    Public Function Ink(f As Form, pictureBox As String) As Integer
+        Return Ink(CType(Ctl(f, pictureBox), PictureBox).Image)
+    End Function
+
+    ''' <summary>Runs a sheet's own PrintPage handler into a preview page, with no dialog.</summary>
+    Public Function PrintedPage(sheet As Form) As Image
+        Dim pd As New PrintDocument()
+        Dim preview As New PreviewPrintController()
+        pd.PrintController = preview
+        Dim handler = sheet.GetType().GetMethod("pd_PrintPage", BindingFlags.NonPublic Or BindingFlags.Instance)
+        AddHandler pd.PrintPage, CType([Delegate].CreateDelegate(GetType(PrintPageEventHandler), sheet, handler), PrintPageEventHandler)
+        pd.Print()
+        Return preview.GetPreviewPageInfo()(0).Image
+    End Function
+
+    Public Sub CloseAll()
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Close()
+        Next
+    End Sub
+End Module

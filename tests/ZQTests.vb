@@ -1,0 +1,92 @@
+''' <summary>
+''' ZQ1 (Form11, sheets Form12 and Form13, tiles Form14) and ZQ2 (Form21, sheets Form22 and Form23,
+''' tiles Form24): the two main forms share their layout and button names.
+''' </summary>
+Public Class ZQTests
+    Implements IDisposable
+
+    Private Shared Function Main(set_ As Integer) As Form
+        Dim f As Form = If(set_ = 1, CType(App.Forms.Form11, Form), App.Forms.Form21)
+        f.Show()
+        Return f
+    End Function
+
+    <Theory, InlineData(1), InlineData(2)>
+    Public Sub AProblemButtonShowsThatProblemAndAnswersDrawItsAnswers(set_ As Integer)
+        Dim f As Object = Main(set_)
+        Click(f, "Button6")
+        Dim answer4 As String = f.mkota(1)
+        Assert.NotEqual("", answer4)
+        Assert.True(Ink(f, "PictureBox1") > 0)
+        Assert.Equal(0, Ink(f, "PictureBox3"))
+        Click(f, "Button7")
+        Assert.True(Ink(f, "PictureBox3") > 0)
+        Click(f, "Button1")
+        Assert.NotEqual(answer4, f.mkota(1))
+        Assert.Equal(0, Ink(f, "PictureBox3"))
+    End Sub
+
+    <Theory, InlineData(1), InlineData(2)>
+    Public Sub ThreeProblemPrintFillsTheSlotsAndOpensBothSheets(set_ As Integer)
+        Dim f As Object = Main(set_)
+        Click(f, "Button13")
+        Dim twelfth = CType(f.monst.Clone(), String()), twelfthAnswers = CType(f.mkota.Clone(), String())
+        Dim twelfthLines = CType(f.miti.Clone(), Integer())
+        Click(f, "Button5")
+        Dim fifth = CType(f.monst.Clone(), String())
+        Click(f, "RadioButton14")
+        Click(f, "RadioButton19")
+        Click(f, "RadioButton27")
+        Click(f, "Button8")
+        For i = 1 To 20
+            Assert.Equal(twelfth(i), f.mondai(i))
+            Assert.Equal(twelfthAnswers(i), f.monkotas(i))
+            Assert.Equal(twelfthLines(i), f.moniti(i))
+            Assert.Equal(fifth(i), f.mondai(i + 20))
+        Next
+        Dim sheet As Form = If(set_ = 1, CType(App.Forms.Form12, Form), App.Forms.Form22)
+        Dim answers As Form = If(set_ = 1, CType(App.Forms.Form13, Form), App.Forms.Form23)
+        Assert.True(sheet.Visible And answers.Visible)
+        Assert.True(Ink(sheet, "PictureBox1") > 0)
+        Assert.True(Ink(answers, "PictureBox1") > 0)
+        Assert.True(Ink(PrintedPage(answers)) > 0)
+    End Sub
+
+    <Theory, InlineData(1), InlineData(2)>
+    Public Sub SheetsFollowTheFillInAndBoldChoices(set_ As Integer)
+        Dim f As Form = Main(set_)
+        Dim sheet = Function()
+                        Click(f, "Button8")
+                        Return Ink(If(set_ = 1, CType(App.Forms.Form12, Form), App.Forms.Form22), "PictureBox1")
+                    End Function
+        Dim boldFillIn = sheet()
+        Click(f, "RadioButton39")
+        Dim boldPlain = sheet()
+        Click(f, "RadioButton2")
+        Dim regularPlain = sheet()
+        Assert.True(boldFillIn > boldPlain)
+        Assert.True(boldPlain > regularPlain)
+        Assert.True(regularPlain > 0)
+    End Sub
+
+    <Theory, InlineData(1), InlineData(2)>
+    Public Sub HintOpensBothWindowsAndATileReopensItsProblem(set_ As Integer)
+        Dim f As Object = Main(set_)
+        Click(f, "Button9")
+        Assert.True(App.Forms.Form15.Visible And App.Forms.Form16.Visible)
+        Click(f, "Button7")
+        Click(f, "Button16")
+        Dim tiles As Form = If(set_ = 1, CType(App.Forms.Form14, Form), App.Forms.Form24)
+        Click(tiles, "PictureBox9")
+        f = If(set_ = 1, CType(App.Forms.Form11, Form), App.Forms.Form21)
+        Assert.True(f.Visible)
+        Dim fromTile As String = f.monst(1)
+        f.mon9()
+        Assert.Equal(f.monst(1), fromTile)
+        Assert.Equal(0, Ink(f, "PictureBox3"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseAll()
+    End Sub
+End Class
