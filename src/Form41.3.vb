@@ -1,32 +1,37 @@
 Partial Public Class form41
     Inherits System.Windows.Forms.Form
 
-    Public pic As Bitmap
+    Public pic As New Bitmap(600, 600)
+    Dim pg As Graphics = Graphics.FromImage(pic)
     ''' <summary>
     ''' g4c1 to g4c3 receive the pictures of slots 1 to 3 in Button8_Click.
     ''' </summary>
-    Dim pg, g4c1, g4c2, g4c3 As Graphics
-    Dim img, img3 As Bitmap
+    Public g4can1 As New Bitmap(600, 600)
+    Dim g4c1 As Graphics = Graphics.FromImage(g4can1)
+    Public g4can2 As New Bitmap(600, 600)
+    Dim g4c2 As Graphics = Graphics.FromImage(g4can2)
+    Public g4can3 As New Bitmap(600, 600)
+    Dim g4c3 As Graphics = Graphics.FromImage(g4can3)
     ''' <summary>
     ''' mondai, monstkota, monkotas and moniti hold the three chosen problems in blocks of 20. Slot
     ''' s uses indices 20×(s-1)+1 to 20×s. The other arrays hold only the problem last built,
     ''' starting at index 1.
     ''' </summary>
-    Public moniti() As Integer
-    Public monkotas() As String
-    Public mondai() As String
-    Public monstkota() As String
-    Public mkota() As String
-    Public monst() As String
-    Public stkota() As String
-    Public itist() As Integer
-    Public miti() As Integer
+    Public moniti(100) As Integer
+    Public monkotas(100) As String
+    Public mondai(100) As String
+    Public monstkota(100) As String
+    Public mkota(20) As String
+    Public monst(20) As String
+    Public stkota(20) As String
+    Public itist(20) As Integer
+    Public miti(20) As Integer
 
 
     Public Sub mon9()
         ' Button18 opens Form45. mon10 to mon12 show Button19 instead, which opens Form46.
-        Button18.Show()
         syoki()
+        Button18.Show()
         Dim bun(20) As String
         stkota(1) = "　&135+n^&が自然数になるための自然数nを次の考えで求めた。1～11に当てはまることばや式を答えなさい。ただし，同じ記号には同じ適語や式が入る。"
         stkota(2) = "求め方"
@@ -66,7 +71,7 @@ Partial Public Class form41
         mkota(5) = "約数"
         mkota(6) = "3~×5"
         mkota(7) = "奇数"
-        mkota(8) = "1と3~×5,3と3^×5，5と3~，3~と3×5"
+        mkota(8) = "1と3~×5,3と3^×5，5と3~，3^と3×5"
         mkota(9) = "1と135,3と45,5と27,9と15"
         mkota(10) = "k=68とn=67,k=24とn=21,k=16とn=11,k=12とn=3"
         mkota(11) = "67,21,11,3"
@@ -120,8 +125,8 @@ Partial Public Class form41
 
     End Sub
     Public Sub mon10()
-        Button19.Show()
         syoki()
+        Button19.Show()
         Dim bun(20) As String
         stkota(1) = "　下の文は，自然数n,mが&217+n&=m&7&を満たすとき，最小のnを求めるための考え方と答えについて述べている。(1)から(6)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
         stkota(2) = "考え方"
@@ -182,8 +187,8 @@ Partial Public Class form41
 
     End Sub
     Public Sub mon11()
-        Button19.Show()
         syoki()
+        Button19.Show()
         Dim bun(20) As String
         stkota(1) = "　下の文は，&73-2n&が整数となる自然数nと整数を求めるための考え方と答えについて述べている。(1)から(7)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
         stkota(2) = "考え方"
@@ -246,12 +251,12 @@ Partial Public Class form41
 
     End Sub
     Public Sub mon12()
-        Button19.Show()
         syoki()
+        Button19.Show()
         Dim bun(20) As String
-        stkota(1) = "　下の文は，&15n+1&と&50n&がともに整数となる最小の自然数nとそのときのそれぞれの整数の値を求める考え方について述べている。(1)から(7)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        stkota(1) = "　下の文は，&15n+1&と&50n&がともに整数となる最小の自然数nとそのときのそれぞれの整数の値を求める考え方について述べている。(1)から(9)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
         stkota(2) = "考え方"
-        stkota(3) = "　&50n&=&2×5^&=5&2n&より"
+        stkota(3) = "　&50n&=&2×5^n&=5&2n&より"
         stkota(4) = "　kを自然数とするとn=2k^のとき，&50n&=10kで整数になる。"
         stkota(5) = "　&15n+1&=&15×2k^+1&より，30k^+1が整数の2乗になればよい。"
         stkota(6) = "  　k=1のとき31適さず，k=2のとき121=11^適する。"
@@ -259,9 +264,9 @@ Partial Public Class form41
         stkota(8) = "　nは8で，&15n+1&=11と&50n&=20である。"
 
         bun(20) = "　&15n+1&と&50n&がともに整数となる最小の自然数nとそのときのそれぞれの整数の値を求めなさい。また，考え方も述べなさい。"
-        bun(1) = "　下の文は，&15n+1&と&50n&がともに整数となる最小の自然数nとそのときのそれぞれの整数の値を求める考え方について述べている。(1)から(7)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        bun(1) = "　下の文は，&15n+1&と&50n&がともに整数となる最小の自然数nとそのときのそれぞれの整数の値を求める考え方について述べている。(1)から(9)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
         bun(2) = "考え方"
-        bun(3) = "　&50n&=&2×5^&=(  (1)  )より"
+        bun(3) = "　&50n&=&2×5^n&=(  (1)  )より"
         bun(4) = "　kを自然数とするとn=(  (2)  )のとき，&50n&=(  (3)  )で整数になる。"
         bun(5) = "　&15n+1&=&15×2k^+1&より，(  (4)  )が整数の2乗になればよい。"
         bun(6) = "  　k=1のとき(  (5)  )適さず，k=2のとき121=(  (6)  )適する。"
@@ -653,7 +658,7 @@ Partial Public Class form41
         Form47.Show()
     End Sub
 
-    Private Sub form41_Load(sender As Object, e As EventArgs)
+    Private Sub form41_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Button9.Hide()
         Button17.Hide()
         Button18.Hide()

@@ -20,24 +20,24 @@ Partial Public Class form41
         ' still has characters to drop until the loop ends.
         For ff = 1 To Len(st)
 
-            If Left(st, 1) >= "a" And Left(st, ff) < "{" Then
-                g3.DrawString(Left(st, 1), fntcc, Brushes.Black, xx + ss, (yy - 6) + 2)
-                If Left(st, 1) = "m" Or Left(st, 1) = "w" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, ff) < "{" Then
+                g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + ss, (yy - 6) + 2)
+                If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     ss = ss + 22
                 Else
                     ss = ss + 15
                 End If
                 cc = cc + 1
-            ElseIf Left(st, 1) = "~" Then
+            ElseIf Strings.Left(st, 1) = "~" Then
                 g3.DrawString("3", fntt, Brushes.Black, xx + ss + 3, yy)
                 ss = ss + 12
                 cc = cc + 1
-            ElseIf Left(st, 1) = "¡" Then
+            ElseIf Strings.Left(st, 1) = "¡" Then
                 g3.DrawString("4", fntt, Brushes.Black, xx + ss + 3, yy)
                 ss = ss + 12
                 cc = cc + 1
 
-            ElseIf Left(st, 1) = "Í" Then '(
+            ElseIf Strings.Left(st, 1) = "Í" Then '(
                 ' The scratch bitmap is reused for every bracket, so it is cleared to white first.
                 ' Drawing it 200 high from a 100-high source stretches the bracket to double
                 ' height so it spans stacked fractions.
@@ -46,30 +46,30 @@ Partial Public Class form41
                 g3.DrawImage(imgmond3, xx + ss + 5, yy - 12, 50, 200)
                 ss = ss + 11
                 cc = cc + 1
-            ElseIf Left(st, 1) = "Ì" Then ')
+            ElseIf Strings.Left(st, 1) = "Ì" Then ')
                 gmond3.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gmond3.DrawString(")", fnt, Brushes.Black, -4, 0)
                 g3.DrawImage(imgmond3, xx + ss + 3, yy - 12, 50, 200)
                 ss = ss + 14 - 5 + 3
                 cc = cc + 1
-            ElseIf Left(st, 1) = "Ú" Then '{
+            ElseIf Strings.Left(st, 1) = "Ú" Then '{
                 gmond3.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gmond3.DrawString("{", fnt, Brushes.Black, -7, 0)
                 g3.DrawImage(imgmond3, xx + ss + 5, yy - 12, 50, 200)
                 ss = ss + 11
                 cc = cc + 1
-            ElseIf Left(st, 1) = "Ù" Then '}
+            ElseIf Strings.Left(st, 1) = "Ù" Then '}
                 gmond3.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gmond3.DrawString("}", fnt, Brushes.Black, -4, 0)
                 g3.DrawImage(imgmond3, xx + ss + 3, yy - 12, 50, 200)
                 ss = ss + 14 - 5 + 3
                 cc = cc + 1
-            ElseIf Left(st, 1) = "&" Then '下線付き平方根
+            ElseIf Strings.Left(st, 1) = "&" Then '下線付き平方根
                 ' The text up to the closing & is drawn under a root sign. The closing & is left
                 ' at the front of st, so the Remove at the end of this pass drops it.
                 st = st.Remove(0, 1) + "   "
                 ii = st.IndexOf("&")
-                stcc1 = Left(st, ii)
+                stcc1 = Strings.Left(st, ii)
                 stk6 = ""
                 For i = 1 To stcc1.Length + 2
                     stk6 = stk6 + " "
@@ -80,9 +80,9 @@ Partial Public Class form41
                 cc = cc + 1
                 stc1 = stcc1
                 For h = 1 To stcc1.Length
-                    If Left(stc1, 1) >= "a" And Left(stc1, ff) < "{" Then
-                        g3.DrawString(Left(stc1, 1), fntcc, Brushes.Black, xx + ss, yy - 6 + 3)
-                        If Left(stc1, 1) = "m" Or Left(st, 1) = "w" Then
+                    If Strings.Left(stc1, 1) >= "a" And Strings.Left(stc1, ff) < "{" Then
+                        g3.DrawString(Strings.Left(stc1, 1), fntcc, Brushes.Black, xx + ss, yy - 6 + 3)
+                        If Strings.Left(stc1, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                             ss = ss + 18
                         Else
                             ss = ss + 18
@@ -90,16 +90,16 @@ Partial Public Class form41
                         End If
                         cc = cc + 1
 
-                    ElseIf Left(stc1, 1) = "^" Then
+                    ElseIf Strings.Left(stc1, 1) = "^" Then
                         g3.DrawString("2", fntt, Brushes.Black, xx + ss, yy)
                         ss = ss + 10
                         cc = cc + 1
-                    ElseIf Left(stc1, 1) >= "'" And Left(stc1, 1) < ":" Then
-                        g3.DrawString(Left(stc1, 1), fnt, Brushes.Black, xx + ss, yy - 6 + 7)
+                    ElseIf Strings.Left(stc1, 1) >= "'" And Strings.Left(stc1, 1) < ":" Then
+                        g3.DrawString(Strings.Left(stc1, 1), fnt, Brushes.Black, xx + ss, yy - 6 + 7)
                         ss = ss + 15
                         cc = cc + 1
                     Else
-                        g3.DrawString(Left(stc1, 1), fnt, Brushes.Black, xx + ss, yy - 6 + 7)
+                        g3.DrawString(Strings.Left(stc1, 1), fnt, Brushes.Black, xx + ss, yy - 6 + 7)
                         ss = ss + 23
 
                         cc = cc + 1
@@ -109,11 +109,11 @@ Partial Public Class form41
 
                 g3.DrawLine(pen1b, xx + ss - (stcc1.Length * 16) + 10, yy + 1, xx + ss + 5, yy + 1)
 
-            ElseIf Left(st, 1) = "@" Then '下線文字列
+            ElseIf Strings.Left(st, 1) = "@" Then '下線文字列
                 ' The text up to the closing @ is drawn as one run, at 16 pixels per character.
                 st = st.Remove(0, 1) + "   "
                 ii = st.IndexOf("@")
-                stcc1 = Left(st, ii)
+                stcc1 = Strings.Left(st, ii)
                 stk6 = ""
                 For i = 1 To stcc1.Length + 2
                     stk6 = stk6 + " "
@@ -124,11 +124,11 @@ Partial Public Class form41
                 cc = cc + stcc1.Length
 
 
-            ElseIf Left(st, 1) = "¢" Then   '囲み
+            ElseIf Strings.Left(st, 1) = "¢" Then   '囲み
                 ' This works the same as @, with an arc drawn over the run.
                 st = st.Remove(0, 1) + "   "
                 ii = st.IndexOf("¢")
-                stcc1 = Left(st, ii)
+                stcc1 = Strings.Left(st, ii)
                 stk6 = ""
                 For i = 1 To stcc1.Length + 2
                     stk6 = stk6 + " "
@@ -139,30 +139,30 @@ Partial Public Class form41
                 cc = cc + stcc1.Length
                 g3.DrawArc(pen1b, ss - (stcc1.Length * 8) - 8, yy - 2, 24, 10, 185, 170)
 
-            ElseIf Left(st, 1) = "Æ" Then
+            ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fnt, Brushes.Black, xx + ss + 3, yy - 2)
                 g3.DrawString("-", fnt, Brushes.Black, xx + ss + 3, yy + 8)
                 ss = ss + 17
                 cc = cc + 1
-            ElseIf Left(st, 1) = "^" Then
+            ElseIf Strings.Left(st, 1) = "^" Then
                 g3.DrawString("2", fntt, Brushes.Black, xx + ss + 3, yy)
                 ss = ss + 12
                 cc = cc + 1
-            ElseIf Left(st, 1) = "Ò" Then
+            ElseIf Strings.Left(st, 1) = "Ò" Then
                 g3.DrawString("2", fntt, Brushes.Black, xx + ss + 3, yy - 12)
                 ss = ss + 12
                 cc = cc + 1
-            ElseIf Left(st, 1) = "Ó" Then
+            ElseIf Strings.Left(st, 1) = "Ó" Then
                 g3.DrawString("3", fntt, Brushes.Black, xx + ss + 3, yy - 12)
                 ss = ss + 12
                 cc = cc + 1
-            ElseIf Left(st, 1) = "#" Then
+            ElseIf Strings.Left(st, 1) = "#" Then
                 st = st.Remove(0, 1) + "  "
                 ii = st.IndexOf("/")
-                sst6 = Left(st, ii)
+                sst6 = Strings.Left(st, ii)
                 st = st.Remove(0, ii + 1) + "                                       　  "
                 ii = st.IndexOf("#")
-                ss3 = Left(st, ii)
+                ss3 = Strings.Left(st, ii)
                 st = st.Remove(0, ii) + "                                    　 "
                 ss = ss + 2
                 If sst6 = "0" Then
@@ -295,15 +295,15 @@ Partial Public Class form41
                     cc = cc + sst6.ToString.Length + 1
                 End If
             Else
-                g3.DrawString(Left(st, 1), fnt, Brushes.Black, xx + ss, yy)
+                g3.DrawString(Strings.Left(st, 1), fnt, Brushes.Black, xx + ss, yy)
                 ' A character whose LenB equals its length advances 14 pixels and counts one unit.
                 ' Any other character advances 28 pixels and counts two units, except ° at 12
                 ' pixels.
-                If LenB(Left(st, 1)) = Left(st, 1).Length Then
+                If LenB(Strings.Left(st, 1)) = Strings.Left(st, 1).Length Then
                     ss = ss + 14
                     cc = cc + 1
                 Else
-                    If Left(st, 1) = "°" Then
+                    If Strings.Left(st, 1) = "°" Then
                         ss = ss + 12
                     Else
                         ss = ss + 28
@@ -331,6 +331,11 @@ Partial Public Class form41
         Next
     End Sub
     Public Sub syoki()
+        ' Each mon routine shows its own hint button after this, so only that one stays visible.
+        Button9.Hide()
+        Button17.Hide()
+        Button18.Hide()
+        Button19.Hide()
         g.FillRectangle(Brushes.White, 0, 0, PictureBox1.Width, PictureBox1.Height)
         PictureBox1.Image = img
         g3.FillRectangle(Brushes.White, 0, 0, PictureBox3.Width, PictureBox3.Height)
@@ -353,9 +358,9 @@ Partial Public Class form41
 
 
     Public Sub mon1() '問題表示
-        Button9.Show()
         ' syoki clears the answer arrays, so it must run before they are filled below.
         syoki()
+        Button9.Show()
         Dim Mon(0 To 20) As String
         ' stkota holds the complete proof, and Mon holds the same lines with numbered blanks.
         ' Mon(20) is the plain problem without blanks.
@@ -430,6 +435,439 @@ Partial Public Class form41
         miti(18) = 1020
         miti(19) = 200
         miti(20) = 35
+        PictureBox1.Image = img
+    End Sub
+
+    Public Sub mon2() '問題表示
+        syoki()
+        Button9.Show()
+        Dim Mon(0 To 20) As String
+        stkota(1) = "　カレンダーの中で縦に並んだ3つの数について，上の数と下の数の積に49を加えると，真ん中の数の2乗になることを次のように証明した。(1)～(6)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        stkota(2) = "証明"
+        stkota(3) = "　真ん中の数をnとすると，上の数はn-7，下の数はn+7と表すことができる。"
+        stkota(4) = "　　上の数と下の数の積に49を加えると"
+        stkota(5) = "　　　(n-7)(n+7)+49=n^-49+49"
+        stkota(6) = "　                 =n^"
+        stkota(7) = "　したがって，縦に並んだ3つの数の上の数と下の数の積に49を加えると，真ん中の数の2乗になる。"
+        Mon(20) = "　カレンダーの中で縦に並んだ3つの数について，上の数と下の数の積に49を加えると，真ん中の数の2乗になることを証明しなさい。"
+        Mon(1) = "　カレンダーの中で縦に並んだ3つの数について，上の数と下の数の積に49を加えると，真ん中の数の2乗になることを次のように証明した。(1)～(6)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        Mon(2) = "証明"
+        Mon(3) = "　真ん中の数をnとすると，上の数は( (1) )，下の数は( (2) )と表すことができる。"
+        Mon(4) = "　　上の数と下の数の積に49を加えると"
+        Mon(5) = "　　　(      (3)      )=(    (4)    )"
+        Mon(6) = "　                     =( (5) )"
+        Mon(7) = "　したがって，縦に並んだ3つの数の上の数と下の数の積に49を加えると，(     (6)     )になる。"
+
+        mkota(1) = "n-7"
+        mkota(2) = "n+7"
+        mkota(3) = "(n-7)(n+7)+49"
+        mkota(4) = "n^-49+49"
+        mkota(5) = "n^"
+        mkota(6) = "真ん中の数の2乗"
+        itist(1) = 0
+        itist(2) = 200
+        itist(3) = 400
+        itist(4) = 1000
+        itist(5) = 1300
+        itist(6) = 1500
+
+        For i = 1 To 20
+            monst(i) = Mon(i)
+        Next
+
+        gyou2(0, 0, "問", 5)
+
+        gyou2(20, 0, Mon(1), 45)
+        gyou2(20, 120, Mon(2), 44)
+        gyou2(20, 160, Mon(3), 44)
+        gyou2(20, 200, Mon(4), 44)
+        gyou2(20, 240, Mon(5), 44)
+        gyou2(20, 280, Mon(6), 44)
+        gyou2(20, 320, Mon(7), 44)
+
+        miti(1) = 0
+        miti(2) = 120
+        miti(3) = 160
+        miti(4) = 200
+        miti(5) = 240
+        miti(6) = 280
+        miti(7) = 320
+        PictureBox1.Image = img
+    End Sub
+
+    Public Sub mon3() '問題表示
+        syoki()
+        Button9.Show()
+        Dim Mon(0 To 20) As String
+        stkota(1) = "　カレンダーの中で左上から右下へ斜めに並んだ2つの数について，大きい数の2乗から小さい数の2乗をひいた差は，2つの数の和の8倍になることを次のように証明した。(1)～(6)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        stkota(2) = "証明"
+        stkota(3) = "　左上の数をnとすると，右下の数はn+8と表すことができる。"
+        stkota(4) = "　　(n+8)^-n^=n^+16n+64-n^"
+        stkota(5) = "　           =16n+64"
+        stkota(6) = "　           =8{n+(n+8)}"
+        stkota(7) = "　n+(n+8)は2つの数の和だから，8{n+(n+8)}は2つの数の和の8倍である。"
+        stkota(8) = "　したがって，斜めに並んだ2つの数の大きい数の2乗から小さい数の2乗をひいた差は，2つの数の和の8倍になる。"
+        Mon(20) = "　カレンダーの中で左上から右下へ斜めに並んだ2つの数について，大きい数の2乗から小さい数の2乗をひいた差は，2つの数の和の8倍になることを証明しなさい。"
+        Mon(1) = "　カレンダーの中で左上から右下へ斜めに並んだ2つの数について，大きい数の2乗から小さい数の2乗をひいた差は，2つの数の和の8倍になることを次のように証明した。(1)～(6)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        Mon(2) = "証明"
+        Mon(3) = "　左上の数をnとすると，右下の数は( (1) )と表すことができる。"
+        Mon(4) = "　　(   (2)   )=(     (3)     )"
+        Mon(5) = "　             =(  (4)  )"
+        Mon(6) = "　             =8{(   (5)   )}"
+        Mon(7) = "　(   (5)   )は2つの数の和だから，8{(   (5)   )}は(       (6)       )である。"
+        Mon(8) = "　したがって，斜めに並んだ2つの数の大きい数の2乗から小さい数の2乗をひいた差は，2つの数の和の8倍になる。"
+
+        mkota(1) = "n+8"
+        mkota(2) = "(n+8)^-n^"
+        mkota(3) = "n^+16n+64-n^"
+        mkota(4) = "16n+64"
+        mkota(5) = "n+(n+8)"
+        mkota(6) = "2つの数の和の8倍"
+        itist(1) = 0
+        itist(2) = 200
+        itist(3) = 500
+        itist(4) = 1000
+        itist(5) = 1300
+        itist(6) = 1600
+
+        For i = 1 To 20
+            monst(i) = Mon(i)
+        Next
+
+        gyou2(0, 0, "問", 5)
+
+        gyou2(20, 0, Mon(1), 45)
+        gyou2(20, 120, Mon(2), 44)
+        gyou2(20, 160, Mon(3), 44)
+        gyou2(20, 200, Mon(4), 44)
+        gyou2(20, 240, Mon(5), 44)
+        gyou2(20, 280, Mon(6), 44)
+        gyou2(20, 320, Mon(7), 44)
+        gyou2(20, 360, Mon(8), 44)
+
+        miti(1) = 0
+        miti(2) = 120
+        miti(3) = 160
+        miti(4) = 200
+        miti(5) = 240
+        miti(6) = 280
+        miti(7) = 320
+        miti(8) = 360
+        PictureBox1.Image = img
+    End Sub
+
+    Public Sub mon4() '問題表示
+        syoki()
+        Button17.Show()
+        Dim Mon(0 To 20) As String
+        stkota(1) = "　連続する2つの整数で，大きい数の2乗から小さい数の2乗をひいた差は，2つの数の和に等しいことを次のように証明した。(1)～(6)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        stkota(2) = "証明"
+        stkota(3) = "　nを整数とすると，連続する2つの整数は，n，n+1と表すことができる。"
+        stkota(4) = "　　(n+1)^-n^=n^+2n+1-n^"
+        stkota(5) = "　           =2n+1"
+        stkota(6) = "　           =n+(n+1)"
+        stkota(7) = "　したがって，連続する2つの整数で，大きい数の2乗から小さい数の2乗をひいた差は，2つの数の和に等しい。"
+        Mon(20) = "　連続する2つの整数で，大きい数の2乗から小さい数の2乗をひいた差は，2つの数の和に等しいことを証明しなさい。"
+        Mon(1) = "　連続する2つの整数で，大きい数の2乗から小さい数の2乗をひいた差は，2つの数の和に等しいことを次のように証明した。(1)～(6)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        Mon(2) = "証明"
+        Mon(3) = "　nを整数とすると，連続する2つの整数は，n，( (1) )と表すことができる。"
+        Mon(4) = "　　(   (2)   )=(    (3)    )"
+        Mon(5) = "　             =( (4) )"
+        Mon(6) = "　             =(  (5)  )"
+        Mon(7) = "　したがって，連続する2つの整数で，大きい数の2乗から小さい数の2乗をひいた差は，(    (6)    )に等しい。"
+
+        mkota(1) = "n+1"
+        mkota(2) = "(n+1)^-n^"
+        mkota(3) = "n^+2n+1-n^"
+        mkota(4) = "2n+1"
+        mkota(5) = "n+(n+1)"
+        mkota(6) = "2つの数の和"
+        itist(1) = 0
+        itist(2) = 200
+        itist(3) = 500
+        itist(4) = 800
+        itist(5) = 1000
+        itist(6) = 1300
+
+        For i = 1 To 20
+            monst(i) = Mon(i)
+        Next
+
+        gyou2(0, 0, "問", 5)
+
+        gyou2(20, 0, Mon(1), 45)
+        gyou2(20, 120, Mon(2), 44)
+        gyou2(20, 160, Mon(3), 44)
+        gyou2(20, 200, Mon(4), 44)
+        gyou2(20, 240, Mon(5), 44)
+        gyou2(20, 280, Mon(6), 44)
+        gyou2(20, 320, Mon(7), 44)
+
+        miti(1) = 0
+        miti(2) = 120
+        miti(3) = 160
+        miti(4) = 200
+        miti(5) = 240
+        miti(6) = 280
+        miti(7) = 320
+        PictureBox1.Image = img
+    End Sub
+
+    Public Sub mon5() '問題表示
+        syoki()
+        Button17.Show()
+        Dim Mon(0 To 20) As String
+        stkota(1) = "　連続する2つの奇数の積に1を加えると，偶数の2乗になることを次のように証明した。(1)～(7)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        stkota(2) = "証明"
+        stkota(3) = "　nを整数とすると，連続する2つの奇数は，2n+1，2n+3と表すことができる。"
+        stkota(4) = "　　(2n+1)(2n+3)+1=4n^+8n+3+1"
+        stkota(5) = "　                =4n^+8n+4"
+        stkota(6) = "　                =4(n+1)^"
+        stkota(7) = "　                ={2(n+1)}^"
+        stkota(8) = "　n+1は整数だから，2(n+1)は偶数である。"
+        stkota(9) = "　したがって，連続する2つの奇数の積に1を加えると，偶数の2乗になる。"
+        Mon(20) = "　連続する2つの奇数の積に1を加えると，偶数の2乗になることを証明しなさい。"
+        Mon(1) = "　連続する2つの奇数の積に1を加えると，偶数の2乗になることを次のように証明した。(1)～(7)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        Mon(2) = "証明"
+        Mon(3) = "　nを整数とすると，連続する2つの奇数は，2n+1，( (1) )と表すことができる。"
+        Mon(4) = "　　(2n+1)(2n+3)+1=(     (2)     )"
+        Mon(5) = "　                =(    (3)    )"
+        Mon(6) = "　                =(   (4)   )"
+        Mon(7) = "　                =(   (5)   )"
+        Mon(8) = "　n+1は整数だから，(  (6)  )は( (7) )である。"
+        Mon(9) = "　したがって，連続する2つの奇数の積に1を加えると，偶数の2乗になる。"
+
+        mkota(1) = "2n+3"
+        mkota(2) = "4n^+8n+3+1"
+        mkota(3) = "4n^+8n+4"
+        mkota(4) = "4(n+1)^"
+        mkota(5) = "{2(n+1)}^"
+        mkota(6) = "2(n+1)"
+        mkota(7) = "偶数"
+        itist(1) = 0
+        itist(2) = 200
+        itist(3) = 500
+        itist(4) = 800
+        itist(5) = 1000
+        itist(6) = 1250
+        itist(7) = 1500
+
+        For i = 1 To 20
+            monst(i) = Mon(i)
+        Next
+
+        gyou2(0, 0, "問", 5)
+
+        gyou2(20, 0, Mon(1), 45)
+        gyou2(20, 80, Mon(2), 44)
+        gyou2(20, 120, Mon(3), 44)
+        gyou2(20, 160, Mon(4), 44)
+        gyou2(20, 200, Mon(5), 44)
+        gyou2(20, 240, Mon(6), 44)
+        gyou2(20, 280, Mon(7), 44)
+        gyou2(20, 320, Mon(8), 44)
+        gyou2(20, 360, Mon(9), 44)
+
+        miti(1) = 0
+        miti(2) = 80
+        miti(3) = 120
+        miti(4) = 160
+        miti(5) = 200
+        miti(6) = 240
+        miti(7) = 280
+        miti(8) = 320
+        miti(9) = 360
+        PictureBox1.Image = img
+    End Sub
+
+    Public Sub mon6() '問題表示
+        syoki()
+        Button17.Show()
+        Dim Mon(0 To 20) As String
+        stkota(1) = "　連続する2つの偶数の積に1を加えると，奇数の2乗になることを次のように証明した。(1)～(6)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        stkota(2) = "証明"
+        stkota(3) = "　nを整数とすると，連続する2つの偶数は，2n，2n+2と表すことができる。"
+        stkota(4) = "　　2n(2n+2)+1=4n^+4n+1"
+        stkota(5) = "　            =(2n+1)^"
+        stkota(6) = "　nは整数だから，2n+1は奇数である。"
+        stkota(7) = "　したがって，連続する2つの偶数の積に1を加えると，奇数の2乗になる。"
+        Mon(20) = "　連続する2つの偶数の積に1を加えると，奇数の2乗になることを証明しなさい。"
+        Mon(1) = "　連続する2つの偶数の積に1を加えると，奇数の2乗になることを次のように証明した。(1)～(6)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        Mon(2) = "証明"
+        Mon(3) = "　nを整数とすると，連続する2つの偶数は，2n，( (1) )と表すことができる。"
+        Mon(4) = "　　(    (2)    )=(    (3)    )"
+        Mon(5) = "　               =(   (4)   )"
+        Mon(6) = "　nは整数だから，(  (5)  )は( (6) )である。"
+        Mon(7) = "　したがって，連続する2つの偶数の積に1を加えると，奇数の2乗になる。"
+
+        mkota(1) = "2n+2"
+        mkota(2) = "2n(2n+2)+1"
+        mkota(3) = "4n^+4n+1"
+        mkota(4) = "(2n+1)^"
+        mkota(5) = "2n+1"
+        mkota(6) = "奇数"
+        itist(1) = 0
+        itist(2) = 200
+        itist(3) = 500
+        itist(4) = 800
+        itist(5) = 1000
+        itist(6) = 1200
+
+        For i = 1 To 20
+            monst(i) = Mon(i)
+        Next
+
+        gyou2(0, 0, "問", 5)
+
+        gyou2(20, 0, Mon(1), 45)
+        gyou2(20, 80, Mon(2), 44)
+        gyou2(20, 120, Mon(3), 44)
+        gyou2(20, 160, Mon(4), 44)
+        gyou2(20, 200, Mon(5), 44)
+        gyou2(20, 240, Mon(6), 44)
+        gyou2(20, 280, Mon(7), 44)
+
+        miti(1) = 0
+        miti(2) = 80
+        miti(3) = 120
+        miti(4) = 160
+        miti(5) = 200
+        miti(6) = 240
+        miti(7) = 280
+        PictureBox1.Image = img
+    End Sub
+
+    Public Sub mon7() '問題表示
+        syoki()
+        Button17.Show()
+        Dim Mon(0 To 20) As String
+        stkota(1) = "　2桁の自然数の2乗から，その数の十の位の数と一の位の数を入れかえた数の2乗をひいた差は，99の倍数になることを次のように証明した。(1)～(7)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        stkota(2) = "証明"
+        stkota(3) = "　十の位の数をa，一の位の数をbとすると，2桁の自然数は10a+b，入れかえた数は10b+aと表すことができる。"
+        stkota(4) = "　　(10a+b)^-(10b+a)^=100a^+20ab+b^-(100b^+20ab+a^)"
+        stkota(5) = "　                   =99a^-99b^"
+        stkota(6) = "　                   =99(a^-b^)"
+        stkota(7) = "　a^-b^は整数だから，99(a^-b^)は99の倍数である。"
+        stkota(8) = "　したがって，2桁の自然数の2乗から，十の位の数と一の位の数を入れかえた数の2乗をひいた差は，99の倍数になる。"
+        Mon(20) = "　2桁の自然数の2乗から，その数の十の位の数と一の位の数を入れかえた数の2乗をひいた差は，99の倍数になることを証明しなさい。"
+        Mon(1) = "　2桁の自然数の2乗から，その数の十の位の数と一の位の数を入れかえた数の2乗をひいた差は，99の倍数になることを次のように証明した。(1)～(7)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        Mon(2) = "証明"
+        Mon(3) = "　十の位の数をa，一の位の数をbとすると，2桁の自然数は( (1) )，入れかえた数は( (2) )と表すことができる。"
+        Mon(4) = "　　(10a+b)^-(10b+a)^=(              (3)              )"
+        Mon(5) = "　                   =(    (4)    )"
+        Mon(6) = "　                   =(    (5)    )"
+        Mon(7) = "　(  (6)  )は整数だから，(    (5)    )は( (7) )である。"
+        Mon(8) = "　したがって，2桁の自然数の2乗から，十の位の数と一の位の数を入れかえた数の2乗をひいた差は，99の倍数になる。"
+
+        mkota(1) = "10a+b"
+        mkota(2) = "10b+a"
+        mkota(3) = "100a^+20ab+b^-(100b^+20ab+a^)"
+        mkota(4) = "99a^-99b^"
+        mkota(5) = "99(a^-b^)"
+        mkota(6) = "a^-b^"
+        mkota(7) = "99の倍数"
+        itist(1) = 0
+        itist(2) = 200
+        itist(3) = 400
+        itist(4) = 1000
+        itist(5) = 1250
+        itist(6) = 1500
+        itist(7) = 1700
+
+        For i = 1 To 20
+            monst(i) = Mon(i)
+        Next
+
+        gyou2(0, 0, "問", 5)
+
+        gyou2(20, 0, Mon(1), 45)
+        gyou2(20, 120, Mon(2), 44)
+        gyou2(20, 160, Mon(3), 44)
+        gyou2(20, 240, Mon(4), 44)
+        gyou2(20, 280, Mon(5), 44)
+        gyou2(20, 320, Mon(6), 44)
+        gyou2(20, 360, Mon(7), 44)
+        gyou2(20, 400, Mon(8), 44)
+
+        miti(1) = 0
+        miti(2) = 120
+        miti(3) = 160
+        miti(4) = 240
+        miti(5) = 280
+        miti(6) = 320
+        miti(7) = 360
+        miti(8) = 400
+        PictureBox1.Image = img
+    End Sub
+
+    Public Sub mon8() '問題表示
+        syoki()
+        Button17.Show()
+        Dim Mon(0 To 20) As String
+        stkota(1) = "　奇数の2乗から1をひいた数は，8の倍数になることを次のように証明した。(1)～(7)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        stkota(2) = "証明"
+        stkota(3) = "　nを整数とすると，奇数は2n+1と表すことができる。"
+        stkota(4) = "　　(2n+1)^-1=4n^+4n+1-1"
+        stkota(5) = "　           =4n^+4n"
+        stkota(6) = "　           =4n(n+1)"
+        stkota(7) = "　n(n+1)は連続する2つの整数の積だから，偶数であり，mを整数として2mと表せる。"
+        stkota(8) = "　　4n(n+1)=4×2m=8m"
+        stkota(9) = "　mは整数だから，8mは8の倍数である。"
+        stkota(10) = "　したがって，奇数の2乗から1をひいた数は，8の倍数になる。"
+        Mon(20) = "　奇数の2乗から1をひいた数は，8の倍数になることを証明しなさい。"
+        Mon(1) = "　奇数の2乗から1をひいた数は，8の倍数になることを次のように証明した。(1)～(7)の空欄に適語や式を入れなさい。ただし，同じ記号には同じ適語や式が入る。"
+        Mon(2) = "証明"
+        Mon(3) = "　nを整数とすると，奇数は( (1) )と表すことができる。"
+        Mon(4) = "　　( (1) )^-1=(    (2)    )"
+        Mon(5) = "　            =(   (3)   )"
+        Mon(6) = "　            =(   (4)   )"
+        Mon(7) = "　n(n+1)は連続する2つの整数の積だから，( (5) )であり，mを整数として2mと表せる。"
+        Mon(8) = "　　4n(n+1)=4×2m=( (6) )"
+        Mon(9) = "　mは整数だから，( (6) )は(  (7)  )である。"
+        Mon(10) = "　したがって，奇数の2乗から1をひいた数は，8の倍数になる。"
+
+        mkota(1) = "2n+1"
+        mkota(2) = "4n^+4n+1-1"
+        mkota(3) = "4n^+4n"
+        mkota(4) = "4n(n+1)"
+        mkota(5) = "偶数"
+        mkota(6) = "8m"
+        mkota(7) = "8の倍数"
+        itist(1) = 0
+        itist(2) = 200
+        itist(3) = 500
+        itist(4) = 800
+        itist(5) = 1000
+        itist(6) = 1200
+        itist(7) = 1400
+
+        For i = 1 To 20
+            monst(i) = Mon(i)
+        Next
+
+        gyou2(0, 0, "問", 5)
+
+        gyou2(20, 0, Mon(1), 45)
+        gyou2(20, 80, Mon(2), 44)
+        gyou2(20, 120, Mon(3), 44)
+        gyou2(20, 160, Mon(4), 44)
+        gyou2(20, 200, Mon(5), 44)
+        gyou2(20, 240, Mon(6), 44)
+        gyou2(20, 280, Mon(7), 44)
+        gyou2(20, 320, Mon(8), 44)
+        gyou2(20, 360, Mon(9), 44)
+        gyou2(20, 400, Mon(10), 44)
+
+        miti(1) = 0
+        miti(2) = 80
+        miti(3) = 120
+        miti(4) = 160
+        miti(5) = 200
+        miti(6) = 240
+        miti(7) = 280
+        miti(8) = 320
+        miti(9) = 360
+        miti(10) = 400
         PictureBox1.Image = img
     End Sub
 

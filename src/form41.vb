@@ -10,8 +10,10 @@ Partial Public Class form41
     Friend WithEvents Button19 As System.Windows.Forms.Button
 
 #Region "参照リスト"
-    Private g As Graphics
-    Private g3 As Graphics
+    Dim img As New Bitmap(1300, 600)
+    Private g As Graphics = Graphics.FromImage(img)
+    Dim img3 As New Bitmap(1090, 140)
+    Private g3 As Graphics = Graphics.FromImage(img3)
     ''' <summary>
     ''' Counts bytes in Shift_JIS, where a full-width character takes two bytes and an ASCII one
     ''' takes one. For example, LenB("あa") is 3. gyou2 compares this with Length to tell full-width
@@ -44,11 +46,11 @@ Partial Public Class form41
 #End Region
 
 #Region "記号等"
-    Private fnt As Font
-    Private fntc As Font
-    Private fntcc As Font
-    Private fntt As Font
-    Private pen1b As Pen
+    Private fnt As New Font("ＭＳ 明朝", 20)
+    Private fntc As New Font("Times New Roman", 26)
+    Private fntcc As New Font("Times New Roman", 22, FontStyle.Italic)
+    Private fntt As New Font("ＭＳ Ｐゴシック", 12)
+    Private pen1b As New Pen(Color.Black, 1)
 
     ''' <summary>
     ''' Draws a "{" stretched to height bai onto g3. The glyph goes into a white-filled 30x60 bitmap

@@ -192,20 +192,20 @@ Public Class form43
         For iiii As Integer = 1 To st.Length
             ' Þ and Ý only switch mfl on and off. They draw nothing and do not advance, but the
             ' pass still goes through the wrap check.
-            If Left(st, 1) = "Þ" Then
+            If Strings.Left(st, 1) = "Þ" Then
                 mfl = True
                 GoTo jump1
             End If
-            If Left(st, 1) = "Ý" Then
+            If Strings.Left(st, 1) = "Ý" Then
                 mfl = False
                 GoTo jump1
             End If
 
             ' Lowercase letters use the italic fonttype3. 'm' and 'w' advance 22 px and the others
             ' 15 px.
-            If Left(st, 1) >= "a" And Left(st, iiii) < "{" Then
-                g.DrawString(Left(st, 1), fonttype3, Brushes.Black, xx + mx, yy - 6 + 2)
-                If Left(st, 1) = "m" Or Left(st, 1) = "w" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, iiii) < "{" Then
+                g.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + mx, yy - 6 + 2)
+                If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     mx = mx + 22
                 Else
                     mx = mx + 15
@@ -215,7 +215,7 @@ Public Class form43
             End If
             ' "~" draws a small "3" at the top of the text line, and "^" does the same with "2".
             ' "Ò" and "Ó" draw theirs 12 px higher.
-            If Left(st, 1) = "~" Then
+            If Strings.Left(st, 1) = "~" Then
                 g.DrawString("3", fonttype2, Brushes.Black, xx + mx + 3, yy)
                 mx = mx + 12
                 mc += 1
@@ -226,7 +226,7 @@ Public Class form43
             ' spans a two-row fraction. The scratch bitmap is opaque white, so this pastes a
             ' 50×200 white block. Text drawn after it is painted on top, but anything drawn
             ' earlier under the block, including the figure, is covered.
-            If Left(st, 1) = "Í" Then
+            If Strings.Left(st, 1) = "Í" Then
                 ' g5 is reused for each bracket, so it must be cleared first or the previous glyph
                 ' would show through.
                 g5.FillRectangle(Brushes.White, 0, 0, 50, 100)
@@ -237,7 +237,7 @@ Public Class form43
                 GoTo jump1
             End If
 
-            If Left(st, 1) = "Ì" Then
+            If Strings.Left(st, 1) = "Ì" Then
                 g5.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g5.DrawString(")", fonttype1, Brushes.Black, -4, 0)
                 g.DrawImage(img5, xx + mx + 3, yy - 12, 50, 200)
@@ -246,7 +246,7 @@ Public Class form43
                 GoTo jump1
             End If
 
-            If Left(st, 1) = "Ú" Then
+            If Strings.Left(st, 1) = "Ú" Then
                 g5.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g5.DrawString("{", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(img5, xx + mx + 5, yy - 12, 50, 200)
@@ -255,7 +255,7 @@ Public Class form43
                 GoTo jump1
             End If
 
-            If Left(st, 1) = "Ù" Then
+            If Strings.Left(st, 1) = "Ù" Then
                 g5.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g5.DrawString("}", fonttype1, Brushes.Black, -4, 0)
                 g.DrawImage(img5, xx + mx + 3, yy - 12, 50, 200)
@@ -267,10 +267,10 @@ Public Class form43
             ' &...& draws a radical over the enclosed text. The closing & must follow, otherwise
             ' IndexOf gives -1 and Left throws. After this block, st starts with the closing &,
             ' which the Remove(0, 1) at the end of the pass consumes.
-            If Left(st, 1) = "&" Then
+            If Strings.Left(st, 1) = "&" Then
                 st = st.Remove(0, 1) + "   "
                 namber = st.IndexOf("&")
-                Dim st4 = Left(st, namber)
+                Dim st4 = Strings.Left(st, namber)
                 Dim st5 As String = ""
                 For i As Integer = 1 To st4.Length + 2
                     st5 = st5 & " "
@@ -284,26 +284,26 @@ Public Class form43
                 For ii As Integer = 1 To st4.Length
                     ' Inside a radical, characters from "'" up to "9" advance 15 px, other
                     ' characters 23 px, and letters 18 px.
-                    If Left(st3, 1) >= "a" And Left(st3, iiii) < "{" Then
-                        g.DrawString(Left(st3, 1), fntcc, Brushes.Black, xx + mx, yy - 6 + 3)
-                        If Left(st3, 1) = "m" Or Left(st, 1) = "w" Then
+                    If Strings.Left(st3, 1) >= "a" And Strings.Left(st3, iiii) < "{" Then
+                        g.DrawString(Strings.Left(st3, 1), fntcc, Brushes.Black, xx + mx, yy - 6 + 3)
+                        If Strings.Left(st3, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                             mx = mx + 18
                         Else
                             mx = mx + 18
                         End If
                         mc += 1
                     Else
-                        If Left(st3, 1) = "^" Then
+                        If Strings.Left(st3, 1) = "^" Then
                             g.DrawString("2", fntt, Brushes.Black, xx + mx, yy)
                             mx = mx + 10
                             mc += 1
                         Else
-                            If Left(st3, 1) >= "'" And Left(st3, 1) < ":" Then
-                                g.DrawString(Left(st3, 1), fnt, Brushes.Black, xx + mx, yy - 6 + 7)
+                            If Strings.Left(st3, 1) >= "'" And Strings.Left(st3, 1) < ":" Then
+                                g.DrawString(Strings.Left(st3, 1), fnt, Brushes.Black, xx + mx, yy - 6 + 7)
                                 mx = mx + 15
                                 mc += 1
                             Else
-                                g.DrawString(Left(st3, 1), fnt, Brushes.Black, xx + mx, yy - 6 + 7)
+                                g.DrawString(Strings.Left(st3, 1), fnt, Brushes.Black, xx + mx, yy - 6 + 7)
                                 mx = mx + 23
                                 mc += 1
                             End If
@@ -320,10 +320,10 @@ Public Class form43
 
             ' @...@ draws its run with one DrawString at 16 px per character. The wrap check runs
             ' only after the whole run, so the run is never split across lines.
-            If Left(st, 1) = "@" Then
+            If Strings.Left(st, 1) = "@" Then
                 st = st.Remove(0, 1) + "   "
                 namber = st.IndexOf("@")
-                Dim st4 = Left(st, namber)
+                Dim st4 = Strings.Left(st, namber)
                 Dim st5 As String = ""
                 For i As Integer = 1 To st4.Length + 2
 
@@ -339,10 +339,10 @@ Public Class form43
             End If
             ' Like @...@, but with a 24×10 arc from 185° through 355°, which is the upper half,
             ' above the run.
-            If Left(st, 1) = "¢" Then
+            If Strings.Left(st, 1) = "¢" Then
                 st = st.Remove(0, 1) + "   "
                 namber = st.IndexOf("¢")
-                Dim st4 = Left(st, namber)
+                Dim st4 = Strings.Left(st, namber)
                 Dim st5 As String = ""
                 For i As Integer = 1 To st4.Length + 2
 
@@ -360,28 +360,28 @@ Public Class form43
             End If
 
             ' "Æ" stacks a "+" 10 px above a "-" in one 17 px slot.
-            If Left(st, 1) = "Æ" Then
+            If Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, xx + mx + 3, yy - 2)
                 g.DrawString("-", fonttype1, Brushes.Black, xx + mx + 3, yy + 8)
                 mx = mx + 17
                 mc += 1
                 GoTo jump1
             End If
-            If Left(st, 1) = "^" Then
+            If Strings.Left(st, 1) = "^" Then
                 g.DrawString("2", fonttype2, Brushes.Black, xx + mx + 3, yy)
                 mx = mx + 12
                 mc += 1
                 GoTo jump1
             End If
 
-            If Left(st, 1) = "Ò" Then
+            If Strings.Left(st, 1) = "Ò" Then
                 g.DrawString("2", fonttype2, Brushes.Black, xx + mx + 3, yy - 12)
                 mx = mx + 12
                 mc += 1
                 GoTo jump1
             End If
 
-            If Left(st, 1) = "Ó" Then
+            If Strings.Left(st, 1) = "Ó" Then
                 g.DrawString("3", fonttype2, Brushes.Black, xx + mx + 3, yy - 12)
                 mx = mx + 12
                 mc += 1
@@ -390,15 +390,15 @@ Public Class form43
 
             ' #num/den# draws a fraction. The '/' must come before the closing '#'. If either is
             ' missing, IndexOf gives -1 and Left throws.
-            If Left(st, 1) = "#" Then
+            If Strings.Left(st, 1) = "#" Then
                 ' The spaces appended across this block, one of them full-width, feed the passes
                 ' this fraction skips. Those passes draw them as blank space after the fraction.
                 st = st.Remove(0, 1) + "  "
                 namber = st.IndexOf("/")
-                Dim st1 = Left(st, namber)
+                Dim st1 = Strings.Left(st, namber)
                 st = st.Remove(0, namber + 1) + "                   　  "
                 namber = st.IndexOf("#")
-                Dim st2 = Left(st, namber)
+                Dim st2 = Strings.Left(st, namber)
                 st = st.Remove(0, namber) + "                    　 "
                 mx = mx + 2
                 ' A numerator of "0" draws just "0", and the denominator is dropped.
@@ -581,17 +581,17 @@ Public Class form43
                 GoTo jump1
             End If
 
-            g.DrawString(Left(st, 1), fonttype1, Brushes.Black, xx + mx, yy)
+            g.DrawString(Strings.Left(st, 1), fonttype1, Brushes.Black, xx + mx, yy)
             ' A character whose length equals its Shift_JIS byte count is single-byte and takes 14
             ' px and one unit. Anything else takes 28 px and two units.
-            If Left(st, 1).Length = LenB(Left(st, 1)) Then
+            If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                 mx = mx + 14
                 mc += 1
                 GoTo jump1
             End If
             ' This only affects a "°" that encodes to more than one byte. It is counted as two
             ' units but advances just 12 px.
-            If Left(st, 1) = "°" Then
+            If Strings.Left(st, 1) = "°" Then
                 mx = mx + 12
             Else
                 mx = mx + 28
@@ -641,53 +641,53 @@ jump1:
         Dim mx As Integer = 0
         Dim mc As Integer = 0
         For iiii As Integer = 1 To st.Length
-            If Left(st, 1) >= "a" And Left(st, iiii) <= "z" Then
-                g3.DrawString(Left(st, 1), fonttype3, Brushes.Black, xx + mx, yy - 6 + 2)
-                If Left(st, 1) = "m" Or Left(st, 1) = "w" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, iiii) <= "z" Then
+                g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + mx, yy - 6 + 2)
+                If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     mx = mx + 22
                 Else
                     mx = mx + 15
                 End If
                 mc += 1
             Else
-                If Left(st, 1) = "~" Then
+                If Strings.Left(st, 1) = "~" Then
                     g3.DrawString("3", fonttype2, Brushes.Black, xx + mx + 3, yy)
                     mx = mx + 12
                     mc += 1
                 Else
 
-                    If Left(st, 1) = "Í" Then
+                    If Strings.Left(st, 1) = "Í" Then
                         g5.FillRectangle(Brushes.White, 0, 0, 50, 100)
                         g5.DrawString("(", fonttype1, Brushes.Black, -7, 0)
                         g3.DrawImage(img5, xx + mx + 5, yy - 12, 50, 200)
                         mx = mx + 11
                         mc += 1
                     Else
-                        If Left(st, 1) = "Ì" Then
+                        If Strings.Left(st, 1) = "Ì" Then
                             g5.FillRectangle(Brushes.White, 0, 0, 50, 100)
                             g5.DrawString(")", fonttype1, Brushes.Black, -4, 0)
                             g3.DrawImage(img5, xx + mx + 3, yy - 12, 50, 200)
                             mx = mx + 14 - 5 + 3
                             mc += 1
                         Else
-                            If Left(st, 1) = "Ú" Then
+                            If Strings.Left(st, 1) = "Ú" Then
                                 g5.FillRectangle(Brushes.White, 0, 0, 50, 100)
                                 g5.DrawString("{", fonttype1, Brushes.Black, -7, 0)
                                 g3.DrawImage(img5, xx + mx + 5, yy - 12, 50, 200)
                                 mx = mx + 11
                                 mc += 1
                             Else
-                                If Left(st, 1) = "Ù" Then
+                                If Strings.Left(st, 1) = "Ù" Then
                                     g5.FillRectangle(Brushes.White, 0, 0, 50, 100)
                                     g5.DrawString("}", fonttype1, Brushes.Black, -4, 0)
                                     g3.DrawImage(img5, xx + mx + 3, yy - 12, 50, 200)
                                     mx = mx + 14 - 5 + 3
                                     mc += 1
                                 Else
-                                    If Left(st, 1) = "&" Then
+                                    If Strings.Left(st, 1) = "&" Then
                                         st = st.Remove(0, 1) + "   "
                                         namber = st.IndexOf("&")
-                                        Dim st4 = Left(st, namber)
+                                        Dim st4 = Strings.Left(st, namber)
                                         Dim st5 As String = ""
                                         For i As Integer = 1 To st4.Length + 2
                                             st5 = st5 & " "
@@ -698,27 +698,27 @@ jump1:
                                         mc += 1
                                         Dim st3 As String = st4
                                         For ii As Integer = 1 To st4.Length
-                                            If Left(st3, 1) >= "a" And Left(st3, iiii) < "{" Then
+                                            If Strings.Left(st3, 1) >= "a" And Strings.Left(st3, iiii) < "{" Then
 
-                                                g3.DrawString(Left(st3, 1), fntcc, Brushes.Black, xx + mx, yy - 6 + 3)
-                                                If Left(st3, 1) = "m" Or Left(st, 1) = "w" Then
+                                                g3.DrawString(Strings.Left(st3, 1), fntcc, Brushes.Black, xx + mx, yy - 6 + 3)
+                                                If Strings.Left(st3, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                                                     mx = mx + 18
                                                 Else
                                                     mx = mx + 18
                                                 End If
                                                 mc += 1
                                             Else
-                                                If Left(st3, 1) = "^" Then
+                                                If Strings.Left(st3, 1) = "^" Then
                                                     g3.DrawString("2", fntt, Brushes.Black, xx + mx, yy)
                                                     mx = mx + 10
                                                     mc += 1
                                                 Else
-                                                    If Left(st3, 1) >= "'" And Left(st3, 1) < ":" Then
-                                                        g3.DrawString(Left(st3, 1), fnt, Brushes.Black, xx + mx, yy - 6 + 7)
+                                                    If Strings.Left(st3, 1) >= "'" And Strings.Left(st3, 1) < ":" Then
+                                                        g3.DrawString(Strings.Left(st3, 1), fnt, Brushes.Black, xx + mx, yy - 6 + 7)
                                                         mx = mx + 15
                                                         mc += 1
                                                     Else
-                                                        g3.DrawString(Left(st3, 1), fnt, Brushes.Black, xx + mx, yy - 6 + 7)
+                                                        g3.DrawString(Strings.Left(st3, 1), fnt, Brushes.Black, xx + mx, yy - 6 + 7)
                                                         mx = mx + 23
                                                         mc += 1
                                                     End If
@@ -728,10 +728,10 @@ jump1:
                                         Next
                                         g3.DrawLine(pen1b, xx + mx - st4.Length * 16 + 10, yy + 1, xx + mx + 5, yy + 1)
                                     Else
-                                        If Left(st, 1) = "@" Then
+                                        If Strings.Left(st, 1) = "@" Then
                                             st = st.Remove(0, 1) + "   "
                                             namber = st.IndexOf("@")
-                                            Dim st4 = Left(st, namber)
+                                            Dim st4 = Strings.Left(st, namber)
                                             Dim st5 As String = ""
                                             For i As Integer = 1 To st4.Length + 2
 
@@ -746,10 +746,10 @@ jump1:
                                             mx = mx + st4.Length * 16
                                             mc += st4.Length
                                         Else
-                                            If Left(st, 1) = "¢" Then
+                                            If Strings.Left(st, 1) = "¢" Then
                                                 st = st.Remove(0, 1) + "   "
                                                 namber = st.IndexOf("¢")
-                                                Dim st4 = Left(st, namber)
+                                                Dim st4 = Strings.Left(st, namber)
                                                 Dim st5 As String = ""
                                                 For i As Integer = 1 To st4.Length + 2
 
@@ -765,36 +765,36 @@ jump1:
                                                 mc += st4.Length
                                                 g3.DrawArc(pen1b, mx - st4.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
                                             Else
-                                                If Left(st, 1) = "Æ" Then
+                                                If Strings.Left(st, 1) = "Æ" Then
                                                     g3.DrawString("+", fonttype1, Brushes.Black, xx + mx + 3, yy - 2)
                                                     g3.DrawString("-", fonttype1, Brushes.Black, xx + mx + 3, yy + 8)
                                                     mx = mx + 17
                                                     mc += 1
                                                 Else
-                                                    If Left(st, 1) = "^" Then
+                                                    If Strings.Left(st, 1) = "^" Then
                                                         g3.DrawString("2", fonttype2, Brushes.Black, xx + mx + 3, yy)
                                                         mx = mx + 12
                                                         mc += 1
 
                                                     Else
-                                                        If Left(st, 1) = "Ò" Then
+                                                        If Strings.Left(st, 1) = "Ò" Then
                                                             g3.DrawString("2", fonttype2, Brushes.Black, xx + mx + 3, yy - 12)
                                                             mx = mx + 12
                                                             mc += 1
 
                                                         Else
-                                                            If Left(st, 1) = "Ó" Then
+                                                            If Strings.Left(st, 1) = "Ó" Then
                                                                 g3.DrawString("3", fonttype2, Brushes.Black, xx + mx + 3, yy - 12)
                                                                 mx = mx + 12
                                                                 mc += 1
                                                             Else
-                                                                If Left(st, 1) = "#" Then
+                                                                If Strings.Left(st, 1) = "#" Then
                                                                     st = st.Remove(0, 1) + "  "
                                                                     namber = st.IndexOf("/")
-                                                                    Dim st1 = Left(st, namber)
+                                                                    Dim st1 = Strings.Left(st, namber)
                                                                     st = st.Remove(0, namber + 1) + "                   　  "
                                                                     namber = st.IndexOf("#")
-                                                                    Dim st2 = Left(st, namber)
+                                                                    Dim st2 = Strings.Left(st, namber)
                                                                     st = st.Remove(0, namber) + "                    　 "
 
                                                                     mx = mx + 2
@@ -928,12 +928,12 @@ jump1:
                                                                     End If
                                                                 Else
 
-                                                                    g3.DrawString(Left(st, 1), fonttype1, Brushes.Black, xx + mx, yy)
-                                                                    If Left(st, 1).Length = LenB(Left(st, 1)) Then
+                                                                    g3.DrawString(Strings.Left(st, 1), fonttype1, Brushes.Black, xx + mx, yy)
+                                                                    If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                                                                         mx = mx + 14
                                                                         mc += 1
                                                                     Else
-                                                                        If Left(st, 1) = "°" Then
+                                                                        If Strings.Left(st, 1) = "°" Then
                                                                             mx = mx + 12
                                                                         Else
                                                                             mx = mx + 28

@@ -1,0 +1,2 @@
+Public Class Form45
+End Class

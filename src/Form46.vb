@@ -1,0 +1,2 @@
+Public Class Form46
+End Class

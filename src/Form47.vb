@@ -1,0 +1,2 @@
+Public Class Form47
+End Class
