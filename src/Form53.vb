@@ -196,25 +196,25 @@ Public Class Form53
         For i = 1 To st.Length
             ' Þ and Ý switch san on and off; san only moves denominator characters and draws
             ' nothing itself.
-            If Left(st, 1) = "Þ" Then
+            If Strings.Left(st, 1) = "Þ" Then
                 san = True
 
-            ElseIf Left(st, 1) = "Ý" Then
+            ElseIf Strings.Left(st, 1) = "Ý" Then
                 san = False
-            ElseIf Left(st, 1) >= "a" And Left(st, i) < "{" Then
-                g.DrawString(Left(st, 1), fonttype3, Brushes.Black, xx + hst, yy - 6 + 2)
-                If Left(st, 1) = "m" Or Left(st, 1) = "w" Then
+            ElseIf Strings.Left(st, 1) >= "a" And Strings.Left(st, i) < "{" Then
+                g.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + hst, yy - 6 + 2)
+                If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     hst = hst + 22
                 Else
                     hst = hst + 15
                 End If
                 hsu += 1
 
-            ElseIf Left(st, 1) = "~" Then
+            ElseIf Strings.Left(st, 1) = "~" Then
                 g.DrawString("3", fonttype2, Brushes.Black, xx + hst + 3, yy)
                 hst = hst + 12
                 hsu += 1
-            ElseIf Left(st, 1) = "Í" Then
+            ElseIf Strings.Left(st, 1) = "Í" Then
                 g3w.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 ' The bracket is drawn into a 50x100 box and stretched to 50x200, doubling its
                 ' height so it can enclose a stacked fraction. The box is filled white, so it
@@ -225,7 +225,7 @@ Public Class Form53
 
                 hst = hst + 11
                 hsu += 1
-            ElseIf Left(st, 1) = "Ì" Then
+            ElseIf Strings.Left(st, 1) = "Ì" Then
                 g3w.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g3w.DrawString(")", fonttype1, Brushes.Black, -4, 0) ')
                 g.DrawImage(img3w, xx + hst + 3, yy - 12, 50, 200)
@@ -233,19 +233,19 @@ Public Class Form53
 
                 hst = hst + 14 - 5 + 3
                 hsu += 1
-            ElseIf Left(st, 1) = "Ú" Then
+            ElseIf Strings.Left(st, 1) = "Ú" Then
                 g3w.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g3w.DrawString("{", fonttype1, Brushes.Black, -7, 0) '{
                 g.DrawImage(img3w, xx + hst + 5, yy - 12, 50, 200)
                 hst = hst + 11
                 hsu += 1
-            ElseIf Left(st, 1) = "Ù" Then
+            ElseIf Strings.Left(st, 1) = "Ù" Then
                 g3w.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g3w.DrawString("}", fonttype1, Brushes.Black, -4, 0) '}
                 g.DrawImage(img3w, xx + hst + 3, yy - 12, 50, 200)
                 hst = hst + 14 - 5 + 3
                 hsu += 1
-            ElseIf Left(st, 1) = "&" Then
+            ElseIf Strings.Left(st, 1) = "&" Then
                 ' The For bound was fixed from the original length, but this branch consumes the
                 ' whole &...& run in one pass, so the string is padded to keep Remove supplied.
                 ' Example: "&12&" gives four passes; the run uses the first pass and seven pad
@@ -254,7 +254,7 @@ Public Class Form53
                 ' A run must be closed by the same marker; if it is missing, IndexOf returns -1
                 ' and Left raises an exception.
                 bunmojisu = st.IndexOf("&")
-                st4 = Left(st, bunmojisu)
+                st4 = Strings.Left(st, bunmojisu)
                 st5 = ""
                 For kk = 1 To st4.Length + 2
                     st5 += " "
@@ -269,25 +269,25 @@ Public Class Form53
                 hsu += 1
                 st3 = st4
                 For x = 1 To st4.Length
-                    If Left(st3, 1) >= "a" And Left(st3, i) < "{" Then
-                        g.DrawString(Left(st3, 1), fntcc, Brushes.Black, xx + hst, yy - 6 + 3)
+                    If Strings.Left(st3, 1) >= "a" And Strings.Left(st3, i) < "{" Then
+                        g.DrawString(Strings.Left(st3, 1), fntcc, Brushes.Black, xx + hst, yy - 6 + 3)
 
-                        If Left(st3, 1) = "m" Or Left(st, 1) = "w" Then
+                        If Strings.Left(st3, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                             hst = hst + 18
                         Else
                             hst = hst + 18
                         End If
                         hsu += 1
-                    ElseIf Left(st3, 1) = "^" Then
+                    ElseIf Strings.Left(st3, 1) = "^" Then
                         g.DrawString("2", fntt, Brushes.Black, xx + hst, yy)
                         hst = hst + 10
                         hsu += 1
-                    ElseIf Left(st3, 1) >= "'" And Left(st3, 1) < ":" Then
-                        g.DrawString(Left(st3, 1), fnt, Brushes.Black, xx + hst, yy - 6 + 7)
+                    ElseIf Strings.Left(st3, 1) >= "'" And Strings.Left(st3, 1) < ":" Then
+                        g.DrawString(Strings.Left(st3, 1), fnt, Brushes.Black, xx + hst, yy - 6 + 7)
                         hst = hst + 15
                         hsu += 1
                     Else
-                        g.DrawString(Left(st3, 1), fnt, Brushes.Black, xx + hst, yy - 6 + 7)
+                        g.DrawString(Strings.Left(st3, 1), fnt, Brushes.Black, xx + hst, yy - 6 + 7)
                         hst = hst + 23
                         hsu += 1
                     End If
@@ -298,10 +298,10 @@ Public Class Form53
                 ' the last one.
                 g.DrawLine(pen1b, xx + hst - st4.Length * 16 + 10, yy + 1, xx + hst + 5, yy + 1)
 
-            ElseIf Left(st, 1) = "@" Then
+            ElseIf Strings.Left(st, 1) = "@" Then
                 st = st.Remove(0, 1) + "   "
                 bunmojisu = st.IndexOf("@")
-                st4 = Left(st, bunmojisu)
+                st4 = Strings.Left(st, bunmojisu)
                 st5 = ""
                 For kk = 1 To st4.Length + 2
                     st5 += " "
@@ -314,10 +314,10 @@ Public Class Form53
                 hsu = hsu + st4.Length
 
 
-            ElseIf Left(st, 1) = "¢" Then
+            ElseIf Strings.Left(st, 1) = "¢" Then
                 st = st.Remove(0, 1) + "   "
                 bunmojisu = st.IndexOf("¢")
-                st4 = Left(st, bunmojisu)
+                st4 = Strings.Left(st, bunmojisu)
                 st5 = ""
                 For kk = 1 To st4.Length + 2
                     st5 += " "
@@ -330,37 +330,37 @@ Public Class Form53
                 ' over the run.
                 g.DrawArc(pen1b, hst - st4.Length * 8 - 8 + 20, yy - 2, 24, 10, 170 + 15, 170)
 
-            ElseIf Left(st, 1) = "Æ" Then
+            ElseIf Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, xx + hst + 3, yy - 2)
                 g.DrawString("-", fonttype1, Brushes.Black, xx + hst + 3, yy + 8)
                 ' The minus sits 10 px under the plus to form ±.
                 hst = hst + 17
                 hsu += 1
 
-            ElseIf Left(st, 1) = "^" Then
+            ElseIf Strings.Left(st, 1) = "^" Then
                 ' ^ and ~ put a small 2 or 3 at line height; Ò and Ó draw the same digits 12 px
                 ' higher.
                 g.DrawString("2", fonttype2, Brushes.Black, xx + hst + 3, yy)
                 hst = hst + 12
                 hsu += 1
-            ElseIf Left(st, 1) = "Ò" Then
+            ElseIf Strings.Left(st, 1) = "Ò" Then
                 g.DrawString("2", fonttype2, Brushes.Black, xx + hst + 3, yy - 12)
                 hst = hst + 12
                 hsu += 1
-            ElseIf Left(st, 1) = "Ó" Then
+            ElseIf Strings.Left(st, 1) = "Ó" Then
                 g.DrawString("3", fonttype2, Brushes.Black, xx + hst + 3, yy - 12)
                 hst = hst + 12
                 hsu += 1
-            ElseIf Left(st, 1) = "#" Then
+            ElseIf Strings.Left(st, 1) = "#" Then
                 ' A fraction is written #numerator/denominator#. Both markers and the slash must
                 ' be present, or Left gets -1 and throws. The long space pads feed the remaining
                 ' passes of the fixed-count loop.
                 st = st.Remove(0, 1) + "  "
                 bunmojisu = st.IndexOf("/")
-                bunshi = Left(st, bunmojisu)
+                bunshi = Strings.Left(st, bunmojisu)
                 st = st.Remove(0, bunmojisu + 1) + "                   　  "
                 bunmojisu = st.IndexOf("#")
-                bunbo = Left(st, bunmojisu)
+                bunbo = Strings.Left(st, bunmojisu)
                 st = st.Remove(0, bunmojisu) + "                    　 "
 
 
@@ -538,14 +538,14 @@ Public Class Form53
 
                 End If
             Else
-                g.DrawString(Left(st, 1), fonttype1, Brushes.Black, xx + hst, yy)
+                g.DrawString(Strings.Left(st, 1), fonttype1, Brushes.Black, xx + hst, yy)
                 ' A Shift_JIS byte count of 1 means half-width: 14 px and one unit. Two-byte
                 ' characters take 28 px and two units, except ° which is narrowed to 12 px.
-                If Left(st, 1).Length = LenB(Left(st, 1)) Then
+                If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                     hst = hst + 14
                     hsu = hsu + 1
                 Else
-                    If Left(st, 1) = "°" Then
+                    If Strings.Left(st, 1) = "°" Then
                         hst = hst + 12
                     Else
                         hst = hst + 28
@@ -611,20 +611,20 @@ Public Class Form53
         Dim st5 As String
         For i = 1 To st.Length
 
-            If Left(st, 1) >= "a" And Left(st, i) <= "z" Then
-                g3.DrawString(Left(st, 1), fonttype3, Brushes.Black, xx + hst, yy - 6 + 2)
-                If Left(st, 1) = "m" Or Left(st, 1) = "w" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+                g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + hst, yy - 6 + 2)
+                If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     hst = hst + 22
                 Else
                     hst = hst + 15
                 End If
                 hsu += 1
 
-            ElseIf Left(st, 1) = "~" Then
+            ElseIf Strings.Left(st, 1) = "~" Then
                 g3.DrawString("3", fonttype2, Brushes.Black, xx + hst + 3, yy)
                 hst = hst + 12
                 hsu += 1
-            ElseIf Left(st, 1) = "Í" Then
+            ElseIf Strings.Left(st, 1) = "Í" Then
                 g3w.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g3w.DrawString("(", fonttype1, Brushes.Black, -7, 0) '(
                 g3.DrawImage(img3w, xx + hst + 5, yy - 12, 50, 200)
@@ -632,7 +632,7 @@ Public Class Form53
 
                 hst = hst + 11
                 hsu += 1
-            ElseIf Left(st, 1) = "Ì" Then
+            ElseIf Strings.Left(st, 1) = "Ì" Then
                 g3w.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g3w.DrawString(")", fonttype1, Brushes.Black, -4, 0) ')
                 g3.DrawImage(img3w, xx + hst + 3, yy - 12, 50, 200)
@@ -640,22 +640,22 @@ Public Class Form53
 
                 hst = hst + 14 - 5 + 3
                 hsu += 1
-            ElseIf Left(st, 1) = "Ú" Then
+            ElseIf Strings.Left(st, 1) = "Ú" Then
                 g3w.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g3w.DrawString("{", fonttype1, Brushes.Black, -7, 0) '{
                 g3.DrawImage(img3w, xx + hst + 5, yy - 12, 50, 200)
                 hst = hst + 11
                 hsu += 1
-            ElseIf Left(st, 1) = "Ù" Then
+            ElseIf Strings.Left(st, 1) = "Ù" Then
                 g3w.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g3w.DrawString("}", fonttype1, Brushes.Black, -4, 0) '}
                 g3.DrawImage(img3w, xx + hst + 3, yy - 12, 50, 200)
                 hst = hst + 14 - 5 + 3
                 hsu += 1
-            ElseIf Left(st, 1) = "&" Then
+            ElseIf Strings.Left(st, 1) = "&" Then
                 st = st.Remove(0, 1) + "   "
                 bunmojisu = st.IndexOf("&")
-                st4 = Left(st, bunmojisu)
+                st4 = Strings.Left(st, bunmojisu)
                 st5 = ""
                 For kk = 1 To st4.Length + 2
                     st5 += " "
@@ -668,25 +668,25 @@ Public Class Form53
                 hsu += 1
                 st3 = st4
                 For x = 1 To st4.Length
-                    If Left(st3, 1) >= "a" And Left(st3, i) < "{" Then
-                        g3.DrawString(Left(st3, 1), fntcc, Brushes.Black, xx + hst, yy - 6 + 3)
+                    If Strings.Left(st3, 1) >= "a" And Strings.Left(st3, i) < "{" Then
+                        g3.DrawString(Strings.Left(st3, 1), fntcc, Brushes.Black, xx + hst, yy - 6 + 3)
 
-                        If Left(st3, 1) = "m" Or Left(st, 1) = "w" Then
+                        If Strings.Left(st3, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                             hst = hst + 18
                         Else
                             hst = hst + 18
                         End If
                         hsu += 1
-                    ElseIf Left(st3, 1) = "^" Then
+                    ElseIf Strings.Left(st3, 1) = "^" Then
                         g3.DrawString("2", fntt, Brushes.Black, xx + hst, yy)
                         hst = hst + 10
                         hsu += 1
-                    ElseIf Left(st3, 1) >= "'" And Left(st3, 1) < ":" Then
-                        g3.DrawString(Left(st3, 1), fnt, Brushes.Black, xx + hst, yy - 6 + 7)
+                    ElseIf Strings.Left(st3, 1) >= "'" And Strings.Left(st3, 1) < ":" Then
+                        g3.DrawString(Strings.Left(st3, 1), fnt, Brushes.Black, xx + hst, yy - 6 + 7)
                         hst = hst + 15
                         hsu += 1
                     Else
-                        g3.DrawString(Left(st3, 1), fnt, Brushes.Black, xx + hst, yy - 6 + 7)
+                        g3.DrawString(Strings.Left(st3, 1), fnt, Brushes.Black, xx + hst, yy - 6 + 7)
                         hst = hst + 23
                         hsu += 1
                     End If
@@ -695,10 +695,10 @@ Public Class Form53
 
                 g3.DrawLine(pen1b, xx + hst - st4.Length * 16 + 10, yy + 1, xx + hst + 5, yy + 1)
 
-            ElseIf Left(st, 1) = "@" Then
+            ElseIf Strings.Left(st, 1) = "@" Then
                 st = st.Remove(0, 1) + "   "
                 bunmojisu = st.IndexOf("@")
-                st4 = Left(st, bunmojisu)
+                st4 = Strings.Left(st, bunmojisu)
                 st5 = ""
                 For kk = 1 To st4.Length + 2
                     st5 += " "
@@ -710,10 +710,10 @@ Public Class Form53
                 hsu = hsu + st4.Length
 
 
-            ElseIf Left(st, 1) = "¢" Then
+            ElseIf Strings.Left(st, 1) = "¢" Then
                 st = st.Remove(0, 1) + "   "
                 bunmojisu = st.IndexOf("¢")
-                st4 = Left(st, bunmojisu)
+                st4 = Strings.Left(st, bunmojisu)
                 st5 = ""
                 For kk = 1 To st4.Length + 2
                     st5 += " "
@@ -724,31 +724,31 @@ Public Class Form53
                 hsu = hsu + st4.Length
                 g3.DrawArc(pen1b, hst - st4.Length * 8 - 8, yy - 2, 24, 10, 170 + 15, 170)
 
-            ElseIf Left(st, 1) = "Æ" Then
+            ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + hst + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + hst + 3, yy + 8)
                 hst = hst + 17
                 hsu += 1
 
-            ElseIf Left(st, 1) = "^" Then
+            ElseIf Strings.Left(st, 1) = "^" Then
                 g3.DrawString("2", fonttype2, Brushes.Black, xx + hst + 3, yy)
                 hst = hst + 12
                 hsu += 1
-            ElseIf Left(st, 1) = "Ò" Then
+            ElseIf Strings.Left(st, 1) = "Ò" Then
                 g3.DrawString("2", fonttype2, Brushes.Black, xx + hst + 3, yy - 12)
                 hst = hst + 12
                 hsu += 1
-            ElseIf Left(st, 1) = "Ó" Then
+            ElseIf Strings.Left(st, 1) = "Ó" Then
                 g3.DrawString("3", fonttype2, Brushes.Black, xx + hst + 3, yy - 12)
                 hst = hst + 12
                 hsu += 1
-            ElseIf Left(st, 1) = "#" Then
+            ElseIf Strings.Left(st, 1) = "#" Then
                 st = st.Remove(0, 1) + "  "
                 bunmojisu = st.IndexOf("/")
-                bunshi = Left(st, bunmojisu)
+                bunshi = Strings.Left(st, bunmojisu)
                 st = st.Remove(0, bunmojisu + 1) + "                   　  "
                 bunmojisu = st.IndexOf("#")
-                bunbo = Left(st, bunmojisu)
+                bunbo = Strings.Left(st, bunmojisu)
                 st = st.Remove(0, bunmojisu) + "                    　 "
 
 
@@ -883,12 +883,12 @@ Public Class Form53
 
                 End If
             Else
-                g3.DrawString(Left(st, 1), fonttype1, Brushes.Black, xx + hst, yy)
-                If Left(st, 1).Length = LenB(Left(st, 1)) Then
+                g3.DrawString(Strings.Left(st, 1), fonttype1, Brushes.Black, xx + hst, yy)
+                If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                     hst = hst + 14
                     hsu = hsu + 1
                 Else
-                    If Left(st, 1) = "°" Then
+                    If Strings.Left(st, 1) = "°" Then
                         hst = hst + 12
                     Else
                         hst = hst + 28
