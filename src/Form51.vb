@@ -1901,9 +1901,10 @@ Public Class Form51
 
     ''' <summary>
     ''' Gathers the problem chosen in each of the three groups and copies that problem's arrays into
-    ''' its slot block. The order matters: every mon call rebuilds the shared arrays through syoki,
-    ''' so one problem's arrays must be copied before the next is loaded. As a result, PictureBox1
-    ''' ends up showing the third choice and the answer strip is blank.
+    ''' its slot block and its figure into g4can1, g4can2 or g4can3. The order matters: every mon
+    ''' call rebuilds the shared arrays through syoki and redraws pic, so one problem's arrays and
+    ''' figure must be copied before the next is loaded. As a result, PictureBox1 ends up showing
+    ''' the third choice and the answer strip is blank.
     ''' </summary>
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         ' ansu(1) to ansu(3) hold problem numbers 1–12 in the button order 1–9, A, B, C. The
