@@ -27,9 +27,9 @@ Public Class form33
     Dim fnti As Font = New System.Drawing.Font("ＭＳ 明朝", 20, FontStyle.Italic) '人名（教科書由来の人名）
     Dim fntc As Font = New System.Drawing.Font("Times New Roman", 26) '記号；｛
     Dim fntcc As Font = New System.Drawing.Font("Times New Roman", 22, FontStyle.Italic) '記号：（かっこ等）
-    Dim fntccb As Font = New System.Drawing.Font("Times New Roman", 22, FontStyle.Bold + FontStyle.Italic) '記号:（かっこ等；太）
+    Dim fntccb As Font = New System.Drawing.Font("Times New Roman", 22, FontStyle.Bold Or FontStyle.Italic) '記号:（かっこ等；太）
     Dim fntgb As Font = New System.Drawing.Font("ＭＳ 明朝", 16, FontStyle.Bold) '解答集見出し
-    Dim fntgeb As Font = New System.Drawing.Font("Times New Roman", 16, FontStyle.Bold + FontStyle.Italic) '解答集見出し
+    Dim fntgeb As Font = New System.Drawing.Font("Times New Roman", 16, FontStyle.Bold Or FontStyle.Italic) '解答集見出し
     Dim fnttb As Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 9, FontStyle.Bold) '解答集見出し
     Dim fntg As Font = New System.Drawing.Font("ＭＳ 明朝", 16) '解答集
     Dim fntgi As Font = New System.Drawing.Font("ＭＳ 明朝", 16, FontStyle.Italic) '仮名日本語（解答集）　
@@ -183,31 +183,31 @@ Public Class form33
         ' branches keep st long enough that the Remove(0, 1) at the end of each pass never runs
         ' past the end, which would throw.
         For y As Integer = 1 To st.Length
-            If Left(st, 1) = "Þ" Then
+            If Strings.Left(st, 1) = "Þ" Then
                 kflag = True
 
-            ElseIf Left(st, 1) = "Ý" Then
+            ElseIf Strings.Left(st, 1) = "Ý" Then
                 kflag = False
 
-            ElseIf Left(st, 1) >= "a" And Left(st, y) < "{" Then
-                g.DrawString(Left(st, 1), fonttype3, Brushes.Black, xx + x, yy - 6 + 2)
+            ElseIf Strings.Left(st, 1) >= "a" And Strings.Left(st, y) < "{" Then
+                g.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + x, yy - 6 + 2)
                 ' Lower-case letters use the italic fonttype3; m and w get 22 pixels instead of
                 ' 15.
-                If Left(st, 1) = "m" Or Left(st, 1) = "w" Then
+                If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     x = x + 22
                 Else
                     x = x + 15
                 End If
                 i = i + 1
-            ElseIf Left(st, 1) = "~" Then
+            ElseIf Strings.Left(st, 1) = "~" Then
                 g.DrawString("3", fonttype2, Brushes.Black, xx + x + 3, yy)
                 x = x + 12
                 i = i + 1
-            ElseIf Left(st, 1) = "¡" Then
+            ElseIf Strings.Left(st, 1) = "¡" Then
                 g.DrawString("4", fonttype2, Brushes.Black, xx + x + 3, yy)
                 x = x + 12
                 i = i + 1
-            ElseIf Left(st, 1) = "Í" Then
+            ElseIf Strings.Left(st, 1) = "Í" Then
                 ' g9 is reused for every bracket, so it is cleared to white first. The 50 by 100
                 ' glyph is stretched to 50 by 200, doubling its height so it spans a fraction. Its
                 ' white background is drawn too and covers that area on g, so only characters
@@ -218,13 +218,13 @@ Public Class form33
 
                 x = x + 11
                 i = i + 1
-            ElseIf Left(st, 1) = "Ì" Then
+            ElseIf Strings.Left(st, 1) = "Ì" Then
                 g9.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g9.DrawString(")", fonttype1, Brushes.Black, -4, 0)
                 g.DrawImage(img9, xx + x + 3, yy - 12, 50, 200)
                 x = x + 14 - 5 + 3
                 i = i + 1
-            ElseIf Left(st, 1) = "Ú" Then
+            ElseIf Strings.Left(st, 1) = "Ú" Then
                 g9.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g9.DrawString("{", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(img9, xx + x + 5, yy - 12, 50, 200)
@@ -233,7 +233,7 @@ Public Class form33
                 x = x + 11
                 i = i + 1
 
-            ElseIf Left(st, 1) = "Ù" Then
+            ElseIf Strings.Left(st, 1) = "Ù" Then
                 g9.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g9.DrawString("}", fonttype1, Brushes.Black, -4, 0)
                 g.DrawImage(img9, xx + x + 3, yy - 12, 50, 200)
@@ -242,7 +242,7 @@ Public Class form33
                 x = x + 14 - 5 + 3
                 i = i + 1
 
-            ElseIf Left(st, 1) = "&" Then
+            ElseIf Strings.Left(st, 1) = "&" Then
                 ' "&...&" draws a root over the enclosed text. The text is cut out and stt1.Length
                 ' + 2 spaces are added to the end of st. The closing "&" is then removed by the
                 ' Remove at the end of the pass.
@@ -252,7 +252,7 @@ Public Class form33
                 ' The closing "&" must be present; otherwise IndexOf returns -1 and Left rejects
                 ' it.
                 i1 = st.IndexOf("&")
-                stt1 = Left(st, i1)
+                stt1 = Strings.Left(st, i1)
                 u2 = ""
                 For a As Integer = 1 To stt1.Length + 2
                     u2 = u2 & " "
@@ -265,25 +265,25 @@ Public Class form33
 
                 stt2 = stt1
                 For x3 As Integer = 1 To stt1.Length
-                    If Left(stt2, 1) >= "a" And Left(stt2, y) < "{" Then
-                        g.DrawString(Left(stt2, 1), fonttype3, Brushes.Black, xx + x, yy - 6 + 3)
-                        If Left(stt2, 1) = "m" Or Left(st, 1) = "w" Then
+                    If Strings.Left(stt2, 1) >= "a" And Strings.Left(stt2, y) < "{" Then
+                        g.DrawString(Strings.Left(stt2, 1), fonttype3, Brushes.Black, xx + x, yy - 6 + 3)
+                        If Strings.Left(stt2, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                             x = x + 18
                         Else
                             x = x + 18
                         End If
                         i = i + 1
-                    ElseIf Left(stt2, 1) = "^" Then
+                    ElseIf Strings.Left(stt2, 1) = "^" Then
                         g.DrawString("2", fonttype2, Brushes.Black, xx + x, yy)
                         x = x + 10
                         i = i + 1
-                    ElseIf Left(stt2, 1) >= "'" And Left(stt2, 1) < ":" Then
-                        g.DrawString(Left(stt2, 1), fonttype1, Brushes.Black, xx + x, yy - 6 + 7)
+                    ElseIf Strings.Left(stt2, 1) >= "'" And Strings.Left(stt2, 1) < ":" Then
+                        g.DrawString(Strings.Left(stt2, 1), fonttype1, Brushes.Black, xx + x, yy - 6 + 7)
                         x = x + 15
                         i = i + 1
 
                     Else
-                        g.DrawString(Left(stt2, 1), fonttype1, Brushes.Black, xx + x, yy - 6 + 7)
+                        g.DrawString(Strings.Left(stt2, 1), fonttype1, Brushes.Black, xx + x, yy - 6 + 7)
                         x = x + 23
                         i = i + 1
                     End If
@@ -292,14 +292,14 @@ Public Class form33
                 '線の長さ
                 g.DrawLine(pen1b, xx + x - (stt1.Length) * 16 + 10, yy + 1, xx + x + 5, yy + 1)
 
-            ElseIf Left(st, 1) = "@" Then
+            ElseIf Strings.Left(st, 1) = "@" Then
                 ' "@...@" draws the enclosed text in one DrawString call and advances 16 pixels
                 ' per character.
                 st = st.Remove(0, 1)
                 st = st & "   "
 
                 i1 = st.IndexOf("@")
-                stt1 = Left(st, i1)
+                stt1 = Strings.Left(st, i1)
                 u2 = ""
                 For a As Integer = 1 To stt1.Length + 2
                     u2 = u2 & " "
@@ -309,13 +309,13 @@ Public Class form33
 
                 x = x + stt1.Length * 16
                 i = i + stt1.Length
-            ElseIf Left(st, 1) = "¢" Then
+            ElseIf Strings.Left(st, 1) = "¢" Then
                 ' "¢...¢" draws the enclosed text with an arc above it.
                 st = st.Remove(0, 1)
                 st = st & "   "
 
                 i1 = st.IndexOf("¢")
-                stt1 = Left(st, i1)
+                stt1 = Strings.Left(st, i1)
                 u2 = ""
                 For a As Integer = 1 To stt1.Length + 2
                     u2 = u2 & " "
@@ -331,26 +331,26 @@ Public Class form33
                 g.DrawArc(pen1b, x - stt1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
 
-            ElseIf Left(st, 1) = "Æ" Then
+            ElseIf Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, xx + x + 3, yy - 2)
                 g.DrawString("-", fonttype1, Brushes.Black, xx + x + 3, yy + 8)
                 x = x + 17
                 i = i + 1
-            ElseIf Left(st, 1) = "^" Then
+            ElseIf Strings.Left(st, 1) = "^" Then
                 g.DrawString("2", fonttype2, Brushes.Black, xx + x + 3, yy)
                 x = x + 12
                 i = i + 1
-            ElseIf Left(st, 1) = "Ò" Then
+            ElseIf Strings.Left(st, 1) = "Ò" Then
                 ' "Ò" and "Ó" draw a small 2 or 3 twelve pixels higher than "^" and "~" do.
                 g.DrawString("2", fonttype2, Brushes.Black, xx + x + 3, yy - 12)
                 x = x + 12
                 i = i + 1
-            ElseIf Left(st, 1) = "Ó" Then
+            ElseIf Strings.Left(st, 1) = "Ó" Then
                 g.DrawString("3", fonttype2, Brushes.Black, xx + x + 3, yy - 12)
                 x = x + 12
                 i = i + 1
 
-            ElseIf Left(st, 1) = "¶" Then
+            ElseIf Strings.Left(st, 1) = "¶" Then
                 ' "¶" draws a root stretched to 180 pixels high. aflag defers its overline from k1
                 ' until the next plain character or fraction is drawn, so the line ends at the pen
                 ' position after that item.
@@ -367,7 +367,7 @@ Public Class form33
                 ' A fraction is written "#numerator/denominator#". The numerator and denominator
                 ' are cut out and the rest is padded. The closing "#" is left at the head, so the
                 ' Remove at the end of the pass discards it.
-                If Left(st, 1) = "#" Then
+                If Strings.Left(st, 1) = "#" Then
                     Dim sf As Integer
                     Dim xx1 As Integer
                     st = st.Remove(0, 1)
@@ -375,11 +375,11 @@ Public Class form33
                     ' A missing "/" or closing "#" makes IndexOf return -1, which Left rejects, so
                     ' every fraction must carry both.
                     i1 = st.IndexOf("/")
-                    stt1 = Left(st, i1)
+                    stt1 = Strings.Left(st, i1)
                     st = st.Remove(0, i1 + 1)
                     st = st & "                   " & "　" & "  "
                     i2 = st.IndexOf("#")
-                    stt2 = Left(st, i2)
+                    stt2 = Strings.Left(st, i2)
                     st = st.Remove(0, i2) & "                    " & "　" & " "
                     x = x + 2
                     ' Numerator "0" draws only "0", and denominator "1" draws the numerator alone.
@@ -561,15 +561,15 @@ Public Class form33
                         End If
                     End If
                 Else
-                    g.DrawString(Left(st, 1), fonttype1, Brushes.Black, xx + x, yy)
+                    g.DrawString(Strings.Left(st, 1), fonttype1, Brushes.Black, xx + x, yy)
                     ' LenB counts Shift_JIS bytes. Half-width characters advance 14 pixels and one
                     ' unit, full-width ones 28 pixels and two units. "°" advances only 12 pixels
                     ' while still counting two units.
-                    If Left(st, 1).Length = LenB(Left(st, 1)) Then
+                    If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                         x = x + 14
                         i = i + 1
                     Else
-                        If Left(st, 1) = "°" Then
+                        If Strings.Left(st, 1) = "°" Then
                             x = x + 12
                         Else
                             x = x + 28
@@ -637,42 +637,42 @@ Public Class form33
         Dim stt1, stt2 As String
         Dim i1, i2 As Integer
         For y As Integer = 1 To st.Length
-            If Left(st, 1) = "Þ" Then
+            If Strings.Left(st, 1) = "Þ" Then
                 kflag = True
 
-            ElseIf Left(st, 1) = "Ý" Then
+            ElseIf Strings.Left(st, 1) = "Ý" Then
                 kflag = False
 
-            ElseIf Left(st, 1) >= "a" And Left(st, y) < "{" Then
-                g3.DrawString(Left(st, 1), fonttype3, Brushes.Black, xx + x, yy - 6 + 2)
-                If Left(st, 1) = "m" Or Left(st, 1) = "w" Then
+            ElseIf Strings.Left(st, 1) >= "a" And Strings.Left(st, y) < "{" Then
+                g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + x, yy - 6 + 2)
+                If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     x = x + 22
                 Else
                     x = x + 15
                 End If
                 i = i + 1
-            ElseIf Left(st, 1) = "~" Then
+            ElseIf Strings.Left(st, 1) = "~" Then
                 g3.DrawString("3", fonttype2, Brushes.Black, xx + x + 3, yy)
                 x = x + 12
                 i = i + 1
-            ElseIf Left(st, 1) = "¡" Then
+            ElseIf Strings.Left(st, 1) = "¡" Then
                 g3.DrawString("4", fonttype2, Brushes.Black, xx + x + 3, yy)
                 x = x + 12
                 i = i + 1
-            ElseIf Left(st, 1) = "Í" Then
+            ElseIf Strings.Left(st, 1) = "Í" Then
                 g9.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g9.DrawString("(", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(img9, xx + x + 5, yy - 12, 50, 200)
 
                 x = x + 11
                 i = i + 1
-            ElseIf Left(st, 1) = "Ì" Then
+            ElseIf Strings.Left(st, 1) = "Ì" Then
                 g9.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g9.DrawString(")", fonttype1, Brushes.Black, -4, 0)
                 g3.DrawImage(img9, xx + x + 3, yy - 12, 50, 200)
                 x = x + 14 - 5 + 3
                 i = i + 1
-            ElseIf Left(st, 1) = "Ú" Then
+            ElseIf Strings.Left(st, 1) = "Ú" Then
                 g9.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g9.DrawString("{", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(img9, xx + x + 5, yy - 12, 50, 200)
@@ -681,7 +681,7 @@ Public Class form33
                 x = x + 11
                 i = i + 1
 
-            ElseIf Left(st, 1) = "Ù" Then
+            ElseIf Strings.Left(st, 1) = "Ù" Then
                 g9.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g9.DrawString("}", fonttype1, Brushes.Black, -4, 0)
                 g3.DrawImage(img9, xx + x + 3, yy - 12, 50, 200)
@@ -690,12 +690,12 @@ Public Class form33
                 x = x + 14 - 5 + 3
                 i = i + 1
 
-            ElseIf Left(st, 1) = "&" Then
+            ElseIf Strings.Left(st, 1) = "&" Then
                 st = st.Remove(0, 1)
                 st = st & "   "
 
                 i1 = st.IndexOf("&")
-                stt1 = Left(st, i1)
+                stt1 = Strings.Left(st, i1)
                 u2 = ""
                 For a As Integer = 1 To stt1.Length + 2
                     u2 = u2 & " "
@@ -708,25 +708,25 @@ Public Class form33
 
                 stt2 = stt1
                 For x3 As Integer = 1 To stt1.Length
-                    If Left(stt2, 1) >= "a" And Left(stt2, y) < "{" Then
-                        g3.DrawString(Left(stt2, 1), fonttype3, Brushes.Black, xx + x, yy - 6 + 3)
-                        If Left(stt2, 1) = "m" Or Left(st, 1) = "w" Then
+                    If Strings.Left(stt2, 1) >= "a" And Strings.Left(stt2, y) < "{" Then
+                        g3.DrawString(Strings.Left(stt2, 1), fonttype3, Brushes.Black, xx + x, yy - 6 + 3)
+                        If Strings.Left(stt2, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                             x = x + 18
                         Else
                             x = x + 18
                         End If
                         i = i + 1
-                    ElseIf Left(stt2, 1) = "^" Then
+                    ElseIf Strings.Left(stt2, 1) = "^" Then
                         g3.DrawString("2", fonttype2, Brushes.Black, xx + x, yy)
                         x = x + 10
                         i = i + 1
-                    ElseIf Left(stt2, 1) >= "'" And Left(stt2, 1) < ":" Then
-                        g3.DrawString(Left(stt2, 1), fonttype1, Brushes.Black, xx + x, yy - 6 + 7)
+                    ElseIf Strings.Left(stt2, 1) >= "'" And Strings.Left(stt2, 1) < ":" Then
+                        g3.DrawString(Strings.Left(stt2, 1), fonttype1, Brushes.Black, xx + x, yy - 6 + 7)
                         x = x + 15
                         i = i + 1
 
                     Else
-                        g3.DrawString(Left(stt2, 1), fonttype1, Brushes.Black, xx + x, yy - 6 + 7)
+                        g3.DrawString(Strings.Left(stt2, 1), fonttype1, Brushes.Black, xx + x, yy - 6 + 7)
                         x = x + 23
                         i = i + 1
                     End If
@@ -735,12 +735,12 @@ Public Class form33
                 '線の長さ
                 g3.DrawLine(pen1b, xx + x - (stt1.Length) * 16 + 10, yy + 1, xx + x + 5, yy + 1)
 
-            ElseIf Left(st, 1) = "@" Then
+            ElseIf Strings.Left(st, 1) = "@" Then
                 st = st.Remove(0, 1)
                 st = st & "   "
 
                 i1 = st.IndexOf("@")
-                stt1 = Left(st, i1)
+                stt1 = Strings.Left(st, i1)
                 u2 = ""
                 For a As Integer = 1 To stt1.Length + 2
                     u2 = u2 & " "
@@ -750,12 +750,12 @@ Public Class form33
 
                 x = x + stt1.Length * 16
                 i = i + stt1.Length
-            ElseIf Left(st, 1) = "¢" Then
+            ElseIf Strings.Left(st, 1) = "¢" Then
                 st = st.Remove(0, 1)
                 st = st & "   "
 
                 i1 = st.IndexOf("¢")
-                stt1 = Left(st, i1)
+                stt1 = Strings.Left(st, i1)
                 u2 = ""
                 For a As Integer = 1 To stt1.Length + 2
                     u2 = u2 & " "
@@ -771,25 +771,25 @@ Public Class form33
                 g3.DrawArc(pen1b, x - stt1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
 
-            ElseIf Left(st, 1) = "Æ" Then
+            ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + x + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + x + 3, yy + 8)
                 x = x + 17
                 i = i + 1
-            ElseIf Left(st, 1) = "^" Then
+            ElseIf Strings.Left(st, 1) = "^" Then
                 g3.DrawString("2", fonttype2, Brushes.Black, xx + x + 3, yy)
                 x = x + 12
                 i = i + 1
-            ElseIf Left(st, 1) = "Ò" Then
+            ElseIf Strings.Left(st, 1) = "Ò" Then
                 g3.DrawString("2", fonttype2, Brushes.Black, xx + x + 3, yy - 12)
                 x = x + 12
                 i = i + 1
-            ElseIf Left(st, 1) = "Ó" Then
+            ElseIf Strings.Left(st, 1) = "Ó" Then
                 g3.DrawString("3", fonttype2, Brushes.Black, xx + x + 3, yy - 12)
                 x = x + 12
                 i = i + 1
 
-            ElseIf Left(st, 1) = "¶" Then
+            ElseIf Strings.Left(st, 1) = "¶" Then
                 g9.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g9.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(img9, xx + x + 5, yy - 12, 50, 180)
@@ -800,17 +800,17 @@ Public Class form33
                 aflag = True
                 k1 = xx + x + 3
             Else
-                If Left(st, 1) = "#" Then
+                If Strings.Left(st, 1) = "#" Then
                     Dim sf As Integer
                     Dim xx1 As Integer
                     st = st.Remove(0, 1)
                     st = st & "  "
                     i1 = st.IndexOf("/")
-                    stt1 = Left(st, i1)
+                    stt1 = Strings.Left(st, i1)
                     st = st.Remove(0, i1 + 1)
                     st = st & "                   " & "　" & "  "
                     i2 = st.IndexOf("#")
-                    stt2 = Left(st, i2)
+                    stt2 = Strings.Left(st, i2)
                     st = st.Remove(0, i2) & "                    " & "　" & " "
                     x = x + 2
                     If stt1 = "0" Then
@@ -971,12 +971,12 @@ Public Class form33
                         End If
                     End If
                 Else
-                    g3.DrawString(Left(st, 1), fonttype1, Brushes.Black, xx + x, yy)
-                    If Left(st, 1).Length = LenB(Left(st, 1)) Then
+                    g3.DrawString(Strings.Left(st, 1), fonttype1, Brushes.Black, xx + x, yy)
+                    If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                         x = x + 14
                         i = i + 1
                     Else
-                        If Left(st, 1) = "°" Then
+                        If Strings.Left(st, 1) = "°" Then
                             x = x + 12
                         Else
                             x = x + 28
