@@ -501,12 +501,12 @@ Public Class form31
         Next
     End Sub
     ''' <summary>
-    ''' Ends a mon routine: steps sit 50 px apart from y 100 (the sheets put the answer at 500),
+    ''' Ends a mon routine: steps sit 55 px apart from y 100 (the sheets put the answer at 500),
     ''' and the question is drawn.
     ''' </summary>
     Sub kaku()
         For i = 2 To 9
-            If stkota(i) <> "" Then miti(i) = 50 * i
+            If stkota(i) <> "" Then miti(i) = 55 * i - 10
         Next
         gyou2(0, 0, "問", 5)
         gyou2(20, 0, monst(1), 36)
@@ -558,7 +558,7 @@ Public Class form31
             pq = "#" & pq & "/" & q & "#"
             pp = "#" & pp & "/" & q * q & "#"
         End If
-        monst(1) = "次の数の平方根を求めなさい。　" & pp
+        monst(1) = "　次の数の平方根を求めなさい。　" & pp
         stkota(2) = "(" & pq & ")^=" & pp & "，(-" & pq & ")^=" & pp
         mkota(1) = "Æ" & pq
         kaku()
@@ -569,9 +569,9 @@ Public Class form31
     Public Sub mon2()
         syoki()
         monnum = 2
-        Dim a As Integer = rnd.Next(2, 8)
+        Dim a As Integer = rnd.Next(2, 7)
         Dim b As Integer = sq(rnd.Next(sq.Length))
-        monst(1) = "次の数をa&b&の形に表しなさい。　&" & a * a * b & "&"
+        monst(1) = "　次の数をa&b&の形に表しなさい。　&" & a * a * b & "&"
         stkota(2) = "&" & a * a * b & "&=&" & a & "^×" & b & "&"
         stkota(3) = "=" & rutost(a, b)
         mkota(1) = rutost(a, b)
@@ -583,9 +583,9 @@ Public Class form31
     Public Sub mon3()
         syoki()
         monnum = 3
-        Dim a As Integer = rnd.Next(2, 8)
+        Dim a As Integer = rnd.Next(2, 7)
         Dim b As Integer = sq(rnd.Next(sq.Length))
-        monst(1) = "次の数を&a&の形に表しなさい。　" & rutost(a, b)
+        monst(1) = "　次の数を&a&の形に表しなさい。　" & rutost(a, b)
         stkota(2) = rutost(a, b) & "=&" & a & "^×" & b & "&"
         stkota(3) = "=&" & a * a * b & "&"
         mkota(1) = "&" & a * a * b & "&"
@@ -603,7 +603,7 @@ Public Class form31
             y = sq(rnd.Next(sq.Length))
             rutoseiri(x * y, a, b)
         Loop While a = 1 Or b = 1
-        monst(1) = "次の計算をしなさい。　&" & x & "&×&" & y & "&"
+        monst(1) = "　次の計算をしなさい。　&" & x & "&×&" & y & "&"
         stkota(2) = "&" & x & "&×&" & y & "&=&" & x & "×" & y & "&"
         stkota(3) = "=&" & a & "^×" & b & "&"
         stkota(4) = "=" & rutost(a, b)
@@ -620,7 +620,7 @@ Public Class form31
         Dim a As Integer = rnd.Next(2, 5)
         Dim b As Integer = sq(rnd.Next(3))
         Dim x As Integer = y * a * a * b
-        monst(1) = "次の計算をしなさい。　&" & x & "&÷&" & y & "&"
+        monst(1) = "　次の計算をしなさい。　&" & x & "&÷&" & y & "&"
         stkota(2) = "&" & x & "&÷&" & y & "&=¶#" & x & "/" & y & "#"
         stkota(3) = "=&" & a * a * b & "&"
         stkota(4) = "=&" & a & "^×" & b & "&"
@@ -629,7 +629,7 @@ Public Class form31
         kaku()
     End Sub
     ''' <summary>
-    ''' √(p^2 b) + √(q^2 b) - √(r^2 b) = (p + q - r)√b, never 0.
+    ''' √(p^2 b) + √(q^2 b) - √(r^2 b) = (p + q - r)√b, r unlike p and q and the sum never 0.
     ''' </summary>
     Public Sub mon6()
         syoki()
@@ -640,8 +640,8 @@ Public Class form31
             p = rnd.Next(1, 6)
             q = rnd.Next(1, 6)
             r = rnd.Next(1, 6)
-        Loop While p + q = r
-        monst(1) = "次の計算をしなさい。　&" & p * p * b & "&+&" & q * q * b & "&-&" & r * r * b & "&"
+        Loop While p + q = r Or p = r Or q = r
+        monst(1) = "　次の計算をしなさい。　&" & p * p * b & "&+&" & q * q * b & "&-&" & r * r * b & "&"
         stkota(2) = "=" & rutost(p, b) & "+" & rutost(q, b) & "-" & rutost(r, b)
         stkota(3) = "=(" & p & "+" & q & "-" & r & ")&" & b & "&"
         stkota(4) = "=" & rutost(p + q - r, b)
@@ -660,7 +660,7 @@ Public Class form31
         Dim d As Integer = gcd(a, c * b)
         Dim den As String = "ß" & b
         If c > 1 Then den = c & den
-        monst(1) = "次の数の分母を有理化しなさい。　#" & a & "/" & den & "#"
+        monst(1) = "　次の数の分母を有理化しなさい。　#" & a & "/" & den & "#"
         Dim nu As String = "√" & b
         If a > 1 Then nu = a & nu
         stkota(2) = "#" & a & "/" & den & "#=#" & nu & "/" & c * b & "#"
@@ -688,7 +688,7 @@ Public Class form31
         Loop While p = q
         Dim m As String = rutost(p - q, x)
         If p > q Then m = "+" & m
-        monst(1) = "次の式を展開しなさい。　(&" & x & "&+" & p & ")(&" & x & "&-" & q & ")"
+        monst(1) = "　次の式を展開しなさい。　(&" & x & "&+" & p & ")(&" & x & "&-" & q & ")"
         stkota(2) = "=(&" & x & "&)^+(" & p & "-" & q & ")&" & x & "&-" & p & "×" & q
         stkota(3) = "=" & x & m & "-" & p * q
         stkota(4) = "=" & x - p * q & m
@@ -708,7 +708,7 @@ Public Class form31
         Loop While a >= b
         rutoseiri(a * b, s, t)
         Dim f As String = "+-".Substring(rnd.Next(2), 1)
-        monst(1) = "次の式を展開しなさい。　(&" & a & "&" & f & "&" & b & "&)^"
+        monst(1) = "　次の式を展開しなさい。　(&" & a & "&" & f & "&" & b & "&)^"
         stkota(2) = "=(&" & a & "&)^" & f & "2×&" & a & "&×&" & b & "&+(&" & b & "&)^"
         stkota(3) = "=" & a & f & "2&" & a * b & "&+" & b
         stkota(4) = "=" & a + b & f & rutost(2 * s, t)
@@ -723,7 +723,7 @@ Public Class form31
         monnum = 10
         Dim a As Integer = sq(rnd.Next(sq.Length))
         Dim p As Integer = rnd.Next(1, 10)
-        monst(1) = "x=&" & a & "&+" & p & "，y=&" & a & "&-" & p & "のとき，x^-y^の値を求めなさい。"
+        monst(1) = "　x=&" & a & "&+" & p & "，y=&" & a & "&-" & p & "のとき，x^-y^の値を求めなさい。"
         stkota(2) = "x^-y^=(x+y)(x-y)"
         stkota(3) = "x+y=2&" & a & "&，x-y=" & 2 * p
         stkota(4) = "x^-y^=2&" & a & "&×" & 2 * p
@@ -742,7 +742,7 @@ Public Class form31
             n = rnd.Next(2, 100)
             k = Int(Math.Sqrt(n))
         Loop While k * k = n
-        monst(1) = "&" & n & "&の整数部分をa，小数部分をbとするとき，a，bの値を求めなさい。"
+        monst(1) = "　&" & n & "&の整数部分をa，小数部分をbとするとき，a，bの値を求めなさい。"
         stkota(2) = k & "^=" & k * k & "，" & k + 1 & "^=" & (k + 1) * (k + 1)
         stkota(3) = k & "<&" & n & "&<" & k + 1
         mkota(1) = "a=" & k & "，b=&" & n & "&-" & k
@@ -756,7 +756,7 @@ Public Class form31
         monnum = 12
         Dim a As Integer = rnd.Next(2, 7)
         Dim b As Integer = sq(rnd.Next(sq.Length))
-        monst(1) = "&" & a * a * b & "n&が自然数となるような最小の自然数nを求めなさい。"
+        monst(1) = "　&" & a * a * b & "n&が自然数となるような最小の自然数nを求めなさい。"
         stkota(2) = a * a * b & "=" & a & "^×" & b
         stkota(3) = "n=" & b & "のとき，&" & a * a * b & "n&=&" & a & "^×" & b & "^&=" & a * b
         mkota(1) = b.ToString
