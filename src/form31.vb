@@ -55,7 +55,7 @@ Public Class form31
         LenB = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(stTarget)
     End Function
     ''' <summary>
-    ''' Lays out one problem string on the sheet starting at (xx, yy), one marker-driven step per
+    ''' Lays out one problem string on the picture starting at (xx, yy), one marker-driven step per
     ''' loop pass. su sets the wrap width: a row breaks once hako reaches 2 * su half-width units or
     ''' yoko passes 27 * su pixels. With su = 21 that is 42 units or 567 px. Rows are 40 px apart
     ''' (tate).
@@ -513,7 +513,7 @@ Public Class form31
         PictureBox1.Image = img
     End Sub
     Function gcd(a As Integer, b As Integer) As Integer
-        If b = 0 Then Return Math.Abs(a)
+        If b = 0 Then Return a
         Return gcd(b, a Mod b)
     End Function
     ''' <summary>
