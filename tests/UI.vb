@@ -20,13 +20,14 @@ Public Module UI
         End If
     End Sub
 
-    ''' <summary>Dark pixels of an image, counted on every third pixel of every third row.</summary>
+    ''' <summary>Dark opaque pixels of an image, counted on every third pixel of every third row.</summary>
     Public Function Ink(img As Image) As Integer
         Dim b As New Bitmap(img)
         Dim n = 0
         For y = 0 To b.Height - 1 Step 3
             For x = 0 To b.Width - 1 Step 3
-                If b.GetPixel(x, y).GetBrightness() < 0.5 Then n += 1
+                Dim c = b.GetPixel(x, y)
+                If c.A > 0 And c.GetBrightness() < 0.5 Then n += 1
             Next
         Next
         Return n
@@ -52,4 +53,24 @@ Public Module UI
             f.Close()
         Next
     End Sub
+End Module
+
+Public Module Dialogs
+    ''' <summary>Runs act and closes each message box it opens; returns how many it opened.</summary>
+    Public Function Messages(act As Action) As Integer
+        Dim n = 0
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If f.Modal Then
+                                       n += 1
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        act()
+        t.Stop()
+        Return n
+    End Function
 End Module
