@@ -1,35 +1,53 @@
 ''' <summary>
-''' Main form of set SQ2 (201 to 212 in Form71 and Form91): twelve kinds of square-root problems,
-''' each drawn anew from random numbers. monN fills monst(1) with the question, mkota(1) with its
-''' answer and stkota(2..9) with the steps at the y offsets miti(2..9), and draws the question.
+''' Main form of set SQ2 (201 to 212 in Form71 and Form91): twelve kinds of square-root problems.
+''' Each monN draws new numbers, builds the question monst(1), its steps stkota(2..9) at y offsets
+''' miti(2..9) and its answer mkota(1), all from those numbers, and draws the question on
+''' PictureBox1. Form66, Form71 and Form91 call monN too, and Form62 to Form65 read mondai, moniti,
+''' monstkota, monkotas and RadioButton1.
 ''' </summary>
 Public Class Form61
-    ''' <summary>
-    ''' img is shown in PictureBox1 (1300×600), and g draws on it for the whole life of the form.
-    ''' </summary>
-    Dim img As New Bitmap(1300, 600)
+    Dim img As New Bitmap(1090, 560)
     Dim g As Graphics = Graphics.FromImage(img)
     Dim fnt As New Font("ＭＳ 明朝", 20, FontStyle.Regular)
-    Dim fntt As New Font("ＭＳ Ｐゴシック", 12, FontStyle.Regular)
+    Dim fntb As New Font("ＭＳ 明朝", 20, FontStyle.Bold)
     Dim fntcc As New Font("Times New Roman", 22, FontStyle.Italic)
+    Dim fntccb As New Font("Times New Roman", 22, FontStyle.Bold Or FontStyle.Italic)
+    Dim fntt As New Font("ＭＳ Ｐゴシック", 12, FontStyle.Regular)
+    Dim fnttb As New Font("ＭＳ Ｐゴシック", 12, FontStyle.Bold)
     Dim pen1b As New Pen(Color.Black, 1)
     Dim rnd As New Random
     ''' <summary>
-    ''' Fonts of gyou2 for text, exponents and letters. They are set here and not in Load, because
-    ''' Form71 and Form91 call the monN routines on a Form61 that was never shown.
+    ''' Set in syoki from RadioButton1, as the sheets set theirs on load: fonttype1 for text,
+    ''' fonttype2 for small digits, fonttype3 for letters.
     ''' </summary>
-    Dim fonttype1 As Font = fnt
-    Dim fonttype2 As Font = fntt
-    Dim fonttype3 As Font = fntcc
+    Dim fonttype1 As Font
+    Dim fonttype2 As Font
+    Dim fonttype3 As Font
     ''' <summary>
-    ''' Filled by the two print buttons and read by Form62 to Form65 (1 to 100). Button8 keeps
-    ''' problem i in the block from (i−1)×10+1: the question and answer at its first index, step k
-    ''' at (i−1)×10+k. Button9 keeps problem i at index i and step k at i+(k−1)×10.
+    ''' Square-free numbers the problems put under the root sign.
+    ''' </summary>
+    Dim sq() As Integer = {2, 3, 5, 6, 7, 10, 11, 13, 14, 15}
+    ''' <summary>
+    ''' Slots the print buttons fill for the sheets. Button15 puts problem i at slot i and its step
+    ''' k at i + (k - 1) × 10 (Form64, Form65); Button16 puts problem i at 1 + (i - 1) × 10 and its
+    ''' step k at (i - 1) × 10 + k (Form62, Form63).
     ''' </summary>
     Public moniti(100) As Integer
     Public monkotas(100) As String
     Public mondai(100) As String
     Public monstkota(100) As String
+    ''' <summary>
+    ''' The kind shown last, which the print buttons start from.
+    ''' </summary>
+    Public monnum As Integer = 1
+    ''' <summary>
+    ''' The problem made last: monst(1) the question, mkota(1) the answer, stkota(2..9) the steps
+    ''' and miti(2..9) their y offsets. Form71 and Form91 copy indexes 1 to 20.
+    ''' </summary>
+    Public mkota(20) As String
+    Public monst(20) As String
+    Public stkota(20) As String
+    Public miti(20) As Integer
     ''' <summary>
     ''' Byte count in Shift_JIS: 1 for half-width and 2 for full-width characters. gyou2 compares
     ''' it with Length to pick the advance.
@@ -450,336 +468,292 @@ Public Class Form61
         Next row
     End Sub
     ''' <summary>
-    ''' Clears the picture and the problem arrays. Every monN calls it first, so no step or answer
-    ''' of the last problem is left over. Indexes 1 to 20 are cleared; index 0 is never used.
+    ''' Clears the picture and the problem arrays and picks the fonts. Every mon routine calls it
+    ''' first; Form71 and Form91 call mon routines on a form never shown, so the fonts are set here
+    ''' rather than on load.
     ''' </summary>
     Public Sub syoki()
+        If RadioButton1.Checked Then
+            fonttype1 = fntb
+            fonttype2 = fnttb
+            fonttype3 = fntccb
+        Else
+            fonttype1 = fnt
+            fonttype2 = fntt
+            fonttype3 = fntcc
+        End If
         g.FillRectangle(Brushes.White, 0, 0, img.Width, img.Height)
-        PictureBox1.Image = img
         For i = 1 To 20
             monst(i) = ""
-            mkota(i) = ""
             stkota(i) = ""
+            mkota(i) = ""
             miti(i) = 0
         Next
     End Sub
     ''' <summary>
-    ''' Data of the problem drawn last: monst(1) the question, mkota(1) its answer, stkota(2..9)
-    ''' the steps and miti(2..9) their y offsets. Form71 and Form91 copy indexes 1 to 20.
+    ''' Ends a mon routine: steps sit 55 px apart from y 100 (the sheets put the answer at 500),
+    ''' and the question is drawn.
     ''' </summary>
-    Public mkota(20) As String
-    Public monst(20) As String
-    Public stkota(20) As String
-    Public miti(20) As Integer
+    Sub kaku()
+        For i = 2 To 9
+            If stkota(i) <> "" Then miti(i) = 55 * i - 10
+        Next
+        gyou2(0, 0, "問", 5)
+        gyou2(20, 0, monst(1), 36)
+        PictureBox1.Image = img
+    End Sub
     ''' <summary>
-    ''' 201: the value of x^2∓2bx+k for x=√a±b. With x−b=√a (or x+b=√a) the expression is
-    ''' (x−b)^2−b^2+k, so its value is a−b^2+k. Example: x=√5+2, x^2−4x+7 gives 5−4+7=8.
+    ''' Splits n into a^2 × b with b free of square factors: 72 gives a = 6, b = 2.
+    ''' </summary>
+    Sub rutoseiri(n As Integer, ByRef a As Integer, ByRef b As Integer)
+        Dim k As Integer = 2
+        a = 1
+        b = n
+        Do While k * k <= b
+            If b Mod (k * k) = 0 Then
+                b = b \ (k * k)
+                a = a * k
+            Else
+                k = k + 1
+            End If
+        Loop
+    End Sub
+    ''' <summary>
+    ''' Text of a√b in gyou2's marks: (3, 2) gives "3&2&", (1, 2) "&2&", (-1, 2) "-&2&", (4, 1) "4".
+    ''' </summary>
+    Function rutost(a As Integer, b As Integer) As String
+        If b = 1 Then Return a.ToString
+        If a = 1 Then Return "&" & b & "&"
+        If a = -1 Then Return "-&" & b & "&"
+        Return a & "&" & b & "&"
+    End Function
+    ''' <summary>
+    ''' The value of x^2 ∓ 2bx + k for x = √a ± b: with x ∓ b = √a it is (x ∓ b)^2 - b^2 + k, so
+    ''' a - b^2 + k. k is never b^2, so a constant is left after the square.
     ''' </summary>
     Public Sub mon1()
         syoki()
-        Dim nek() As Integer = {2, 3, 5, 6, 7, 10, 11, 13, 14, 15}
-        Dim a As Integer = nek(rnd.Next(0, 10))
+        monnum = 1
+        Dim a As Integer = sq(rnd.Next(sq.Length))
         Dim b As Integer = rnd.Next(1, 7)
         Dim k As Integer
-        ' k = b^2 would leave no constant after (x−b)^2, so it is drawn again.
         Do
             k = rnd.Next(1, 21)
         Loop While k = b * b
         Dim c As Integer = k - b * b
-        Dim fu1 As String = "+"
-        Dim fu2 As String = "-"
-        If rnd.Next(0, 2) = 1 Then
-            fu1 = "-"
-            fu2 = "+"
-        End If
+        Dim f1 As String = "+-".Substring(rnd.Next(2), 1)
+        Dim f2 As String = "-"
+        If f1 = "-" Then f2 = "+"
         ' A negative c already carries its minus sign.
         Dim cs As String = c.ToString
-        If c > 0 Then
-            cs = "+" & c
-        End If
-        monst(1) = "　x=&" & a & "&" & fu1 & b & "のとき，x^" & fu2 & 2 * b & "x+" & k & "の値を求めなさい。"
-        mkota(1) = (a + c).ToString
-        stkota(2) = "x" & fu2 & b & "=&" & a & "&だから"
-        stkota(3) = "x^" & fu2 & 2 * b & "x+" & k & "=(x" & fu2 & b & ")^" & cs
+        If c > 0 Then cs = "+" & c
+        monst(1) = "　x=&" & a & "&" & f1 & b & "のとき，x^" & f2 & 2 * b & "x+" & k & "の値を求めなさい。"
+        stkota(2) = "x" & f2 & b & "=&" & a & "&だから"
+        stkota(3) = "x^" & f2 & 2 * b & "x+" & k & "=(x" & f2 & b & ")^" & cs
         stkota(4) = "　　=(&" & a & "&)^" & cs
         stkota(5) = "　　=" & a & cs
         stkota(6) = "　　=" & a + c
-        miti(2) = 120
-        miti(3) = 160
-        miti(4) = 200
-        miti(5) = 240
-        miti(6) = 280
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        mkota(1) = (a + c).ToString
+        kaku()
     End Sub
     ''' <summary>
-    ''' 202: x=√a+√b and y=√a−√b with a>b. x+y=2√a and xy=a−b, so x^2+y^2, x^2+xy+y^2 and
-    ''' x^2−xy+y^2 are (x+y)^2−m·xy for m = 2, 1, 3, with the value 4a−m(a−b).
+    ''' x = √a + √b, y = √a - √b with a > b: x + y = 2√a and xy = a - b, so x^2 + xy + y^2,
+    ''' x^2 + y^2 and x^2 - xy + y^2 are (x + y)^2 - m·xy for m = 1, 2, 3, that is 4a - m(a - b).
     ''' </summary>
     Public Sub mon2()
         syoki()
-        Dim nek() As Integer = {2, 3, 5, 6, 7, 10, 11, 13, 14, 15}
-        Dim a As Integer
-        Dim b As Integer
+        monnum = 2
+        Dim a, b As Integer
         Do
-            a = nek(rnd.Next(0, 10))
-            b = nek(rnd.Next(0, 10))
+            a = sq(rnd.Next(sq.Length))
+            b = sq(rnd.Next(sq.Length))
         Loop Until a > b
         Dim m As Integer = rnd.Next(1, 4)
         Dim siki As String = "x^+xy+y^"
         Dim ms As String = ""
-        Dim mk As String = ""
         If m = 2 Then
             siki = "x^+y^"
             ms = "2"
-            mk = "2×"
         ElseIf m = 3 Then
             siki = "x^-xy+y^"
             ms = "3"
-            mk = "3×"
         End If
         monst(1) = "　x=&" & a & "&+&" & b & "&，y=&" & a & "&-&" & b & "&のとき，" & siki & "の値を求めなさい。"
-        mkota(1) = (4 * a - m * (a - b)).ToString
         stkota(2) = "x+y=2&" & a & "&"
         stkota(3) = "xy=(&" & a & "&)^-(&" & b & "&)^=" & a - b
         stkota(4) = siki & "=(x+y)^-" & ms & "xy"
-        stkota(5) = "　　=(2&" & a & "&)^-" & mk & a - b
+        stkota(5) = "　　=(2&" & a & "&)^-" & ms & "×" & a - b
+        If m = 1 Then stkota(5) = "　　=(2&" & a & "&)^-" & a - b
         stkota(6) = "　　=" & 4 * a & "-" & m * (a - b)
         stkota(7) = "　　=" & 4 * a - m * (a - b)
-        miti(2) = 120
-        miti(3) = 160
-        miti(4) = 200
-        miti(5) = 240
-        miti(6) = 280
-        miti(7) = 320
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        mkota(1) = (4 * a - m * (a - b)).ToString
+        kaku()
     End Sub
     ''' <summary>
-    ''' 203: x=√a±b with a=b^2+1, so 1/x=√a∓b. x+1/x is 2√a, x−1/x is ±2b and x^2+1/x^2 is
-    ''' (2√a)^2−2=4a−2. In the fractions ß is a √ over one digit and á over two.
+    ''' x = √a ± b with a = b^2 + 1, so 1/x = √a ∓ b. x + 1/x is 2√a, x - 1/x is ±2b and
+    ''' x^2 + 1/x^2 = (x + 1/x)^2 - 2 = 4a - 2. In a denominator ß is a root over one digit, á over
+    ''' two.
     ''' </summary>
     Public Sub mon3()
         syoki()
+        monnum = 3
         Dim b As Integer = rnd.Next(1, 7)
         Dim a As Integer = b * b + 1
-        Dim fu1 As String = "+"
-        Dim fu2 As String = "-"
-        If rnd.Next(0, 2) = 1 Then
-            fu1 = "-"
-            fu2 = "+"
-        End If
+        Dim f1 As String = "+-".Substring(rnd.Next(2), 1)
+        Dim f2 As String = "-"
+        If f1 = "-" Then f2 = "+"
         Dim ne As String = "ß" & a
-        If a >= 10 Then
-            ne = "á" & a
-        End If
+        If a >= 10 Then ne = "á" & a
         Dim m As Integer = rnd.Next(1, 4)
         Dim siki As String = "x+#1/x#"
-        If m = 2 Then
-            siki = "x-#1/x#"
-        ElseIf m = 3 Then
-            siki = "x^+#1/x^#"
-        End If
-        monst(1) = "　x=&" & a & "&" & fu1 & b & "のとき，" & siki & "の値を求めなさい。"
+        If m = 2 Then siki = "x-#1/x#"
+        If m = 3 Then siki = "x^+#1/x^#"
+        monst(1) = "　x=&" & a & "&" & f1 & b & "のとき，" & siki & "の値を求めなさい。"
         ' Ý ends the lowered digits that follow ß or á, so the next fraction sits as usual.
-        stkota(2) = "#1/x#=#1/" & ne & fu1 & b & "#Ý=#√" & a & fu2 & b & "/" & a & "-" & b * b & "#"
-        stkota(3) = "　　=&" & a & "&" & fu2 & b
-        miti(2) = 120
-        miti(3) = 170
-        miti(4) = 220
-        miti(5) = 270
+        stkota(2) = "#1/x#=#1/" & ne & f1 & b & "#Ý=#√" & a & f2 & b & "/" & a & "-" & b * b & "#"
+        stkota(3) = "　　=&" & a & "&" & f2 & b
         If m = 1 Then
-            mkota(1) = "2&" & a & "&"
-            stkota(4) = siki & "=(&" & a & "&" & fu1 & b & ")+(&" & a & "&" & fu2 & b & ")"
+            stkota(4) = siki & "=(&" & a & "&" & f1 & b & ")+(&" & a & "&" & f2 & b & ")"
             stkota(5) = "　　=2&" & a & "&"
+            mkota(1) = "2&" & a & "&"
         ElseIf m = 2 Then
-            ' (√a+b)−(√a−b) is 2b and (√a−b)−(√a+b) is −2b.
-            mkota(1) = fu1.Replace("+", "") & 2 * b
-            stkota(4) = siki & "=(&" & a & "&" & fu1 & b & ")-(&" & a & "&" & fu2 & b & ")"
+            ' (√a+b)-(√a-b) is 2b and (√a-b)-(√a+b) is -2b.
+            mkota(1) = (2 * b).ToString
+            If f1 = "-" Then mkota(1) = (-2 * b).ToString
+            stkota(4) = siki & "=(&" & a & "&" & f1 & b & ")-(&" & a & "&" & f2 & b & ")"
             stkota(5) = "　　=" & mkota(1)
         Else
-            mkota(1) = (4 * a - 2).ToString
             stkota(4) = "x+#1/x#=2&" & a & "&"
             stkota(5) = siki & "=(x+#1/x#)^-2"
             stkota(6) = "　　=(2&" & a & "&)^-2"
             stkota(7) = "　　=" & 4 * a & "-2"
             stkota(8) = "　　=" & 4 * a - 2
-            miti(6) = 320
-            miti(7) = 360
-            miti(8) = 400
+            mkota(1) = (4 * a - 2).ToString
         End If
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        kaku()
     End Sub
     ''' <summary>
-    ''' 204: the integer and decimal parts of √N for a non-square N from 2 to 99. n^2&lt;N&lt;(n+1)^2
-    ''' gives n&lt;√N&lt;n+1, so the integer part is n and the decimal part √N−n.
+    ''' All integers n with √a &lt; n &lt; √b: squaring gives a &lt; n^2 &lt; b, and n &gt; 0. The
+    ''' integers run from n1 to n2 (one to three of them); a lies between (n1 - 1)^2 and n1^2, b
+    ''' between n2^2 and (n2 + 1)^2, so neither is a square.
     ''' </summary>
     Public Sub mon4()
         syoki()
-        Dim n As Integer
-        Dim nn As Integer
-        Do
-            nn = rnd.Next(2, 100)
-            n = 1
-            Do While (n + 1) * (n + 1) <= nn
-                n = n + 1
-            Loop
-        Loop While n * n = nn
-        monst(1) = "　&" & nn & "&の整数部分と小数部分を求めなさい。"
-        mkota(1) = "整数部分" & n & "，小数部分&" & nn & "&-" & n
-        stkota(2) = n & "^<" & nn & "<" & n + 1 & "^だから"
-        stkota(3) = "&" & n & "^&<&" & nn & "&<&" & n + 1 & "^&"
-        stkota(4) = "　　" & n & "<&" & nn & "&<" & n + 1
-        stkota(5) = "整数部分は" & n
-        stkota(6) = "小数部分は&" & nn & "&-" & n
-        miti(2) = 120
-        miti(3) = 160
-        miti(4) = 200
-        miti(5) = 240
-        miti(6) = 280
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        monnum = 4
+        Dim n1 As Integer = rnd.Next(2, 7)
+        Dim n2 As Integer = n1 + rnd.Next(0, 3)
+        Dim a As Integer = rnd.Next((n1 - 1) * (n1 - 1) + 1, n1 * n1)
+        Dim b As Integer = rnd.Next(n2 * n2 + 1, (n2 + 1) * (n2 + 1))
+        Dim hei As String = ""
+        Dim kazu As String = ""
+        For n = n1 To n2
+            hei = hei & "，" & n * n
+            kazu = kazu & "，" & n
+        Next
+        monst(1) = "　&" & a & "&<n<&" & b & "&を満たす整数nをすべて求めなさい。"
+        stkota(2) = "&" & a & "&>0だから，n>0"
+        stkota(3) = "各辺を2乗すると，" & a & "<n^<" & b
+        stkota(4) = "n^=" & hei.Substring(1)
+        stkota(5) = "n=" & kazu.Substring(1)
+        mkota(1) = "n=" & kazu.Substring(1)
+        kaku()
     End Sub
     ''' <summary>
-    ''' 205: a is the decimal part of √N (N from 5 to 99, not a square) and n its integer part.
-    ''' a^2+2na=a(a+2n)=(√N−n)(√N+n)=N−n^2.
+    ''' a is the decimal part of √N (N from 5 to 99, no square) and n its integer part:
+    ''' a^2 + 2na = a(a + 2n) = (√N - n)(√N + n) = N - n^2.
     ''' </summary>
     Public Sub mon5()
         syoki()
-        Dim n As Integer
-        Dim nn As Integer
+        monnum = 5
+        Dim nn, n As Integer
         Do
             nn = rnd.Next(5, 100)
-            n = 1
-            Do While (n + 1) * (n + 1) <= nn
-                n = n + 1
-            Loop
+            n = Int(Math.Sqrt(nn))
         Loop While n * n = nn
         monst(1) = "　&" & nn & "&の小数部分をaとするとき，a^+" & 2 * n & "aの値を求めなさい。"
-        mkota(1) = (nn - n * n).ToString
         stkota(2) = n & "^<" & nn & "<" & n + 1 & "^より，" & n & "<&" & nn & "&<" & n + 1
         stkota(3) = "a=&" & nn & "&-" & n
         stkota(4) = "a^+" & 2 * n & "a=a(a+" & 2 * n & ")"
         stkota(5) = "　　=(&" & nn & "&-" & n & ")(&" & nn & "&+" & n & ")"
         stkota(6) = "　　=" & nn & "-" & n * n
         stkota(7) = "　　=" & nn - n * n
-        miti(2) = 120
-        miti(3) = 160
-        miti(4) = 200
-        miti(5) = 240
-        miti(6) = 280
-        miti(7) = 320
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        mkota(1) = (nn - n * n).ToString
+        kaku()
     End Sub
     ''' <summary>
-    ''' 206: compares p√q with r√s by their squares p^2q and r^2s, which differ by at most 15.
+    ''' Compares p√q with r√s by their squares p^2q and r^2s, which differ by at most 15.
     ''' </summary>
     Public Sub mon6()
         syoki()
-        Dim nek() As Integer = {2, 3, 5, 6, 7, 10, 11, 13, 14, 15}
+        monnum = 6
         Dim p, q, r, s As Integer
         Do
             p = rnd.Next(2, 6)
-            q = nek(rnd.Next(0, 10))
+            q = sq(rnd.Next(sq.Length))
             r = rnd.Next(2, 6)
-            s = nek(rnd.Next(0, 10))
+            s = sq(rnd.Next(sq.Length))
         Loop Until p <> r And q <> s And p * p * q <> r * r * s And Math.Abs(p * p * q - r * r * s) <= 15
-        Dim fu As String = "<"
-        If p * p * q > r * r * s Then
-            fu = ">"
-        End If
-        monst(1) = "　" & p & "&" & q & "&と" & r & "&" & s & "&の大小を，不等号を使って表しなさい。"
-        mkota(1) = p & "&" & q & "&" & fu & r & "&" & s & "&"
-        stkota(2) = p & "&" & q & "&=&" & p & "^×" & q & "&=&" & p * p * q & "&"
-        stkota(3) = r & "&" & s & "&=&" & r & "^×" & s & "&=&" & r * r * s & "&"
-        stkota(4) = "&" & p * p * q & "&" & fu & "&" & r * r * s & "&だから"
-        stkota(5) = "　　" & mkota(1)
-        miti(2) = 120
-        miti(3) = 160
-        miti(4) = 200
-        miti(5) = 240
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        Dim f As String = "<"
+        If p * p * q > r * r * s Then f = ">"
+        monst(1) = "　" & rutost(p, q) & "と" & rutost(r, s) & "の大小を，不等号を使って表しなさい。"
+        stkota(2) = rutost(p, q) & "=&" & p & "^×" & q & "&=&" & p * p * q & "&"
+        stkota(3) = rutost(r, s) & "=&" & r & "^×" & s & "&=&" & r * r * s & "&"
+        stkota(4) = "&" & p * p * q & "&" & f & "&" & r * r * s & "&だから"
+        stkota(5) = "　　" & rutost(p, q) & f & rutost(r, s)
+        mkota(1) = rutost(p, q) & f & rutost(r, s)
+        kaku()
     End Sub
     ''' <summary>
-    ''' 207: puts m, p√q and √r in order by their squares m^2, p^2q and r. r has no square factor,
-    ''' so the three squares differ. They are shown in a random order.
+    ''' Puts m, p√q and √r in order by their squares m^2, p^2q and r. r has no square factor, so
+    ''' the three squares differ. The question shows them in a random order.
     ''' </summary>
     Public Sub mon7()
         syoki()
-        Dim nek() As Integer = {2, 3, 5, 6, 7, 10, 11, 13, 14, 15}
-        Dim m, p, q, r As Integer
-        Dim ok As Boolean
+        monnum = 7
+        Dim m, p, q, r, a, b As Integer
         Do
             m = rnd.Next(3, 8)
             p = rnd.Next(2, 5)
-            q = nek(rnd.Next(0, 10))
+            q = sq(rnd.Next(sq.Length))
             r = rnd.Next(m * m - 10, m * m + 11)
-            ok = r > 1
-            For d = 2 To 10
-                If r Mod (d * d) = 0 Then
-                    ok = False
-                End If
-            Next
-        Loop Until ok And p * p * q <> m * m And Math.Abs(p * p * q - m * m) <= 12
+            rutoseiri(r, a, b)
+        Loop Until r > 1 And a = 1 And p * p * q <> m * m And Math.Abs(p * p * q - m * m) <= 12
         Dim ata() As Integer = {m * m, p * p * q, r}
-        Dim hyo() As String = {m.ToString, p & "&" & q & "&", "&" & r & "&"}
-        ' Swaps at random for the order in the question, then sorts for the answer.
+        Dim hyo() As String = {m.ToString, rutost(p, q), rutost(1, r)}
         Dim jun() As Integer = {0, 1, 2}
         For i = 2 To 1 Step -1
-            Dim j As Integer = rnd.Next(0, i + 1)
+            Dim j As Integer = rnd.Next(i + 1)
             Dim t As Integer = jun(i)
             jun(i) = jun(j)
             jun(j) = t
         Next
         monst(1) = "　" & hyo(jun(0)) & "，" & hyo(jun(1)) & "，" & hyo(jun(2)) & "を小さい順に並べなさい。"
-        For i = 0 To 1
-            For j = 0 To 1 - i
-                If ata(jun(j)) > ata(jun(j + 1)) Then
-                    Dim t As Integer = jun(j)
-                    jun(j) = jun(j + 1)
-                    jun(j + 1) = t
-                End If
-            Next
-        Next
-        mkota(1) = hyo(jun(0)) & "<" & hyo(jun(1)) & "<" & hyo(jun(2))
+        Array.Sort(ata, hyo)
         stkota(2) = m & "=&" & m * m & "&"
-        stkota(3) = p & "&" & q & "&=&" & p & "^×" & q & "&=&" & p * p * q & "&"
-        stkota(4) = "&" & ata(jun(0)) & "&<&" & ata(jun(1)) & "&<&" & ata(jun(2)) & "&だから"
-        stkota(5) = "　　" & mkota(1)
-        miti(2) = 120
-        miti(3) = 160
-        miti(4) = 200
-        miti(5) = 240
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        stkota(3) = rutost(p, q) & "=&" & p & "^×" & q & "&=&" & p * p * q & "&"
+        stkota(4) = "&" & ata(0) & "&<&" & ata(1) & "&<&" & ata(2) & "&だから"
+        stkota(5) = "　　" & hyo(0) & "<" & hyo(1) & "<" & hyo(2)
+        mkota(1) = hyo(0) & "<" & hyo(1) & "<" & hyo(2)
+        kaku()
     End Sub
     ''' <summary>
-    ''' 208: counts the natural numbers n with a&lt;√n&lt;b or a≦√n≦b. Squaring gives a^2&lt;n&lt;b^2
-    ''' (b^2−a^2−1 numbers) or a^2≦n≦b^2 (b^2−a^2+1 numbers).
+    ''' Counts the natural numbers n with a &lt; √n &lt; b or a ≦ √n ≦ b. Squaring gives
+    ''' a^2 &lt; n &lt; b^2 (b^2 - a^2 - 1 numbers) or a^2 ≦ n ≦ b^2 (b^2 - a^2 + 1 numbers).
     ''' </summary>
     Public Sub mon8()
         syoki()
+        monnum = 8
         Dim a As Integer = rnd.Next(1, 7)
         Dim b As Integer = a + rnd.Next(1, 4)
-        Dim fu As String = "<"
+        Dim f As String = "<"
         Dim lo As Integer = a * a + 1
         Dim hi As Integer = b * b - 1
-        If rnd.Next(0, 2) = 1 Then
-            fu = "≦"
+        If rnd.Next(2) = 1 Then
+            f = "≦"
             lo = a * a
             hi = b * b
         End If
-        ' Up to five numbers are all listed; more are shortened with …
+        ' Up to five numbers are all listed; more are shortened with ….
         Dim ret As String = lo.ToString
         If hi - lo < 5 Then
             For i = lo + 1 To hi
@@ -788,53 +762,48 @@ Public Class Form61
         Else
             ret = lo & "，" & lo + 1 & "，…，" & hi
         End If
-        monst(1) = "　" & a & fu & "&n&" & fu & b & "を満たす自然数nは何個ありますか。"
-        mkota(1) = hi - lo + 1 & "個"
-        stkota(2) = "各辺を2乗すると，" & a & "^" & fu & "n" & fu & b & "^"
-        stkota(3) = "　　" & a * a & fu & "n" & fu & b * b
+        monst(1) = "　" & a & f & "&n&" & f & b & "を満たす自然数nは何個ありますか。"
+        stkota(2) = "各辺を2乗すると，" & a & "^" & f & "n" & f & b & "^"
+        stkota(3) = "　　" & a * a & f & "n" & f & b * b
         stkota(4) = "n=" & ret
         stkota(5) = hi & "-" & lo & "+1=" & hi - lo + 1
-        miti(2) = 120
-        miti(3) = 160
-        miti(4) = 200
-        miti(5) = 240
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        mkota(1) = hi - lo + 1 & "個"
+        kaku()
     End Sub
     ''' <summary>
-    ''' 209: the least n making √(An) a natural number. A=s^2t with t free of square factors, so
-    ''' n=t and √(An)=st.
+    ''' All natural n that make √(A - n) a natural number: A - n is a square k^2 below A, so
+    ''' n = A - k^2 for k = 1, 2, … while k^2 &lt; A.
     ''' </summary>
     Public Sub mon9()
         syoki()
-        Dim nek() As Integer = {2, 3, 5, 6, 7, 10, 11, 13, 14, 15}
-        Dim s As Integer = rnd.Next(2, 7)
-        Dim t As Integer = nek(rnd.Next(0, 10))
-        Dim aa As Integer = s * s * t
-        monst(1) = "　&" & aa & "n&が自然数となるような，最も小さい自然数nを求めなさい。"
-        mkota(1) = "n=" & t
-        stkota(2) = aa & "=" & s & "^×" & t & "だから"
-        stkota(3) = "&" & aa & "n&=&" & s & "^×" & t & "×n&"
-        stkota(4) = "n=" & t & "のとき，&" & s & "^×" & t & "^&=" & s * t
-        stkota(5) = "最も小さい自然数nは" & t
-        miti(2) = 120
-        miti(3) = 160
-        miti(4) = 200
-        miti(5) = 240
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        monnum = 9
+        Dim aa As Integer = rnd.Next(10, 41)
+        Dim hei As String = ""
+        Dim ns As String = ""
+        Dim kota As String = ""
+        Dim k As Integer = 1
+        Do While k * k < aa
+            hei = hei & "，" & k * k
+            ns = ns & "，" & aa - k * k
+            kota = "，" & aa - k * k & kota
+            k = k + 1
+        Loop
+        monst(1) = "　&" & aa & "-n&が自然数となるような自然数nをすべて求めなさい。"
+        stkota(2) = aa & "-nは" & aa & "より小さい平方数だから"
+        stkota(3) = aa & "-n=" & hei.Substring(1)
+        stkota(4) = "n=" & ns.Substring(1)
+        mkota(1) = "n=" & kota.Substring(1)
+        kaku()
     End Sub
     ''' <summary>
-    ''' 210: all n making √(A/n) a natural number k. A=s^2t with t free of square factors, so k^2
-    ''' divides A exactly when k divides s, and n=A/k^2.
+    ''' All natural n that make √(A/n) a natural number k. A = s^2t with t free of square factors,
+    ''' so k^2 divides A exactly when k divides s, and n = A/k^2.
     ''' </summary>
     Public Sub mon10()
         syoki()
-        Dim nek() As Integer = {2, 3, 5, 6, 7, 10, 11, 13, 14, 15}
+        monnum = 10
         Dim s As Integer = rnd.Next(2, 7)
-        Dim t As Integer = nek(rnd.Next(0, 10))
+        Dim t As Integer = sq(rnd.Next(sq.Length))
         Dim aa As Integer = s * s * t
         Dim ks As String = ""
         Dim ns As String = ""
@@ -847,210 +816,124 @@ Public Class Form61
             End If
         Next
         monst(1) = "　¶#" & aa & "/n#が自然数となるような自然数nをすべて求めなさい。"
-        mkota(1) = "n=" & kota.Substring(1)
-        stkota(2) = "#" & aa & "/n#=k^(kは自然数)とおくと，n=#" & aa & "/k^#"
+        stkota(2) = "#" & aa & "/n# =k^(kは自然数)とおくと，n=#" & aa & "/k^#"
         stkota(3) = aa & "=" & s & "^×" & t & "だから，kは" & s & "の約数"
         stkota(4) = "k=" & ks.Substring(1)
         stkota(5) = "n=" & ns.Substring(1)
-        miti(2) = 130
-        miti(3) = 180
-        miti(4) = 220
-        miti(5) = 260
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        mkota(1) = "n=" & kota.Substring(1)
+        kaku()
     End Sub
     ''' <summary>
-    ''' 211: the side of a square of area S cm^2, or the radius of a circle of area Sπ cm^2.
-    ''' S=s^2t, so the length is √S=s√t.
+    ''' The side of a square of area S cm^2, or the radius of a circle of area Sπ cm^2.
+    ''' S = s^2t, so the length is √S = s√t.
     ''' </summary>
     Public Sub mon11()
         syoki()
-        Dim nek() As Integer = {2, 3, 5, 6, 7, 10, 11, 13, 14, 15}
+        monnum = 11
         Dim s As Integer = rnd.Next(2, 7)
-        Dim t As Integer = nek(rnd.Next(0, 10))
+        Dim t As Integer = sq(rnd.Next(sq.Length))
         Dim ss As Integer = s * s * t
-        If rnd.Next(0, 2) = 0 Then
-            monst(1) = "　面積が" & ss & "@cm@^の正方形の1辺の長さを求めなさい。"
-            stkota(2) = "1辺をx@cm@とすると，x^=" & ss
+        If rnd.Next(2) = 0 Then
+            monst(1) = "　面積が" & ss & "ｃｍ^の正方形の1辺の長さを求めなさい。"
+            stkota(2) = "1辺をxｃｍとすると"
         Else
-            monst(1) = "　面積が" & ss & "π@cm@^の円の半径を求めなさい。"
-            stkota(2) = "半径をx@cm@とすると，πx^=" & ss & "π，x^=" & ss
+            monst(1) = "　面積が" & ss & "πｃｍ^の円の半径を求めなさい。"
+            stkota(2) = "半径をxｃｍとすると，πx^=" & ss & "π"
         End If
-        mkota(1) = s & "&" & t & "&@cm@"
-        stkota(3) = "x>0より，x=&" & ss & "&"
-        stkota(4) = "　　=&" & s & "^×" & t & "&"
-        stkota(5) = "　　=" & s & "&" & t & "&"
-        miti(2) = 120
-        miti(3) = 160
-        miti(4) = 200
-        miti(5) = 240
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        stkota(3) = "　　x^=" & ss
+        stkota(4) = "x>0より，x=&" & ss & "&"
+        stkota(5) = "　　=&" & s & "^×" & t & "&"
+        stkota(6) = "　　=" & rutost(s, t)
+        mkota(1) = rutost(s, t) & "ｃｍ"
+        kaku()
     End Sub
     ''' <summary>
-    ''' 212: the area of a rectangle with sides p√q and r√s. With g the greatest common divisor of
-    ''' q and s, √(qs)=g√u for u=(q/g)(s/g), so the area is prg√u. A coefficient 1 is not written.
+    ''' The area of a rectangle with sides p√q and r√s, q ≠ s: √(qs) = c√u, so the area is
+    ''' prc√u cm^2.
     ''' </summary>
     Public Sub mon12()
         syoki()
-        Dim nek() As Integer = {2, 3, 5, 6, 7, 10, 11, 13, 14, 15}
-        Dim p, q, r, s As Integer
+        monnum = 12
+        Dim p, q, r, s, c, u As Integer
         Do
             p = rnd.Next(1, 5)
-            q = nek(rnd.Next(0, 10))
+            q = sq(rnd.Next(sq.Length))
             r = rnd.Next(1, 5)
-            s = nek(rnd.Next(0, 10))
+            s = sq(rnd.Next(sq.Length))
         Loop While q = s
-        Dim gg As Integer = 1
-        For d = 2 To q
-            If q Mod d = 0 And s Mod d = 0 Then
-                gg = d
-            End If
-        Next
-        Dim u As Integer = (q \ gg) * (s \ gg)
-        Dim ps As String = IIf(p = 1, "", p.ToString)
-        Dim rs As String = IIf(r = 1, "", r.ToString)
-        Dim prs As String = IIf(p * r = 1, "", (p * r).ToString)
-        Dim kos As String = IIf(p * r * gg = 1, "", (p * r * gg).ToString)
-        monst(1) = "　縦" & ps & "&" & q & "&@cm@，横" & rs & "&" & s & "&@cm@の長方形の面積を求めなさい。"
-        mkota(1) = kos & "&" & u & "&@cm@^"
-        stkota(2) = "面積は，" & ps & "&" & q & "&×" & rs & "&" & s & "&"
-        stkota(3) = "　　=" & prs & "&" & q * s & "&"
-        miti(2) = 120
-        miti(3) = 160
-        If gg > 1 Then
-            stkota(4) = "　　=" & prs & "&" & gg & "^×" & u & "&"
-            stkota(5) = "　　=" & kos & "&" & u & "&"
-            miti(4) = 200
-            miti(5) = 240
+        rutoseiri(q * s, c, u)
+        monst(1) = "　縦" & rutost(p, q) & "ｃｍ，横" & rutost(r, s) & "ｃｍの長方形の面積を求めなさい。"
+        stkota(2) = "面積は，" & rutost(p, q) & "×" & rutost(r, s)
+        stkota(3) = "　　=" & rutost(p * r, q * s)
+        If c > 1 Then
+            Dim pr As String = (p * r).ToString
+            If p * r = 1 Then pr = ""
+            stkota(4) = "　　=" & pr & "&" & c & "^×" & u & "&"
+            stkota(5) = "　　=" & rutost(p * r * c, u)
         End If
-        gyou2(0, 0, "問", 5)
-        gyou2(20, 0, monst(1), 45)
-        PictureBox1.Image = img
+        mkota(1) = rutost(p * r * c, u) & "ｃｍ^"
+        kaku()
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         mon1()
     End Sub
-
-    ''' <summary>
-    ''' Draws the steps of the problem drawn last at x 100 and their y offsets, and the answer at
-    ''' y 500, as the answer sheets place them. A second press draws the same text again.
-    ''' </summary>
-    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
-        For i = 2 To 9
-            If stkota(i) <> "" Then
-                gyou2(100, miti(i), stkota(i), 44)
-            End If
-        Next
-        gyou2(100, 500, "答え  " & mkota(1), 44)
-        PictureBox1.Image = img
-    End Sub
-
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         mon2()
     End Sub
-
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         mon3()
     End Sub
-
-    ''' <summary>
-    ''' As on Form11, Button6, Button5 and Button4 are 問4, 問5 and 問6, and the lower rows follow
-    ''' the same pattern.
-    ''' </summary>
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         mon4()
     End Sub
-
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
         mon5()
     End Sub
-
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         mon6()
     End Sub
-
-    Private Sub Button12_Click(sender As Object, e As EventArgs) Handles Button12.Click
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         mon7()
     End Sub
-
-    Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
+    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
         mon8()
     End Sub
-
-    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
+    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
         mon9()
     End Sub
-
-    Private Sub Button15_Click(sender As Object, e As EventArgs) Handles Button15.Click
+    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         mon10()
     End Sub
-
-    Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
+    Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
         mon11()
     End Sub
-
-    Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
+    Private Sub Button12_Click(sender As Object, e As EventArgs) Handles Button12.Click
         mon12()
     End Sub
-
     ''' <summary>
-    ''' Draws 問1 to 問6 with new numbers into the blocks of ten that Form62 and Form63 read: problem
-    ''' i at (i−1)×10+1, step k at (i−1)×10+k. Each problem is copied before the next monN clears
-    ''' the arrays, so the window ends showing 問6.
+    ''' Draws the steps of the shown problem at their miti offsets and the answer at y 500, as the
+    ''' answer sheets place them.
     ''' </summary>
-    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
-        For i = 1 To 6
-            Select Case i
-                Case 1
-                    mon1()
-                Case 2
-                    mon2()
-                Case 3
-                    mon3()
-                Case 4
-                    mon4()
-                Case 5
-                    mon5()
-                Case 6
-                    mon6()
-            End Select
-            mondai(1 + (i - 1) * 10) = monst(1)
-            monkotas(1 + (i - 1) * 10) = mkota(1)
-            For k = 2 To 9
-                monstkota(k + (i - 1) * 10) = stkota(k)
-                moniti(k + (i - 1) * 10) = miti(k)
-            Next
+    Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
+        For i = 2 To 9
+            If stkota(i) <> "" Then gyou2(100, miti(i), stkota(i), 36)
         Next
-        ' Close before Show makes new instances, which read the arrays in their Load.
-        Form62.Close()
-        Form62.Show()
-        Form63.Close()
-        Form63.Show()
+        gyou2(100, 500, "答え  " & mkota(1), 36)
+        PictureBox1.Image = img
     End Sub
-
+    Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
+        Form66.Close()
+        Form66.Show()
+    End Sub
     ''' <summary>
-    ''' Draws 問7 to 問C with new numbers in the layout Form64 and Form65 read: problem i at i, step
-    ''' k at i+(k−1)×10.
+    ''' Six different problems of the shown kind, problem i at slot i and its step k at
+    ''' i + (k - 1) × 10, for Form64 and Form65. The window is left showing the sixth.
     ''' </summary>
-    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
+    Private Sub Button15_Click(sender As Object, e As EventArgs) Handles Button15.Click
         For i = 1 To 6
-            Select Case i
-                Case 1
-                    mon7()
-                Case 2
-                    mon8()
-                Case 3
-                    mon9()
-                Case 4
-                    mon10()
-                Case 5
-                    mon11()
-                Case 6
-                    mon12()
-            End Select
+            Do
+                CallByName(Me, "mon" & monnum, CallType.Method)
+            Loop While Array.IndexOf(mondai, monst(1), 1, i - 1) >= 0
             mondai(i) = monst(1)
             monkotas(i) = mkota(1)
             For k = 2 To 9
@@ -1063,12 +946,25 @@ Public Class Form61
         Form65.Close()
         Form65.Show()
     End Sub
-
     ''' <summary>
-    ''' Closes and reopens the tile window Form66, so it starts afresh.
+    ''' The shown kind and the five after it (12 is followed by 1), problem i at slot
+    ''' 1 + (i - 1) × 10 and its step k at (i - 1) × 10 + k, for Form62 and Form63. The window is
+    ''' left showing the sixth, whose kind the next print starts from.
     ''' </summary>
     Private Sub Button16_Click(sender As Object, e As EventArgs) Handles Button16.Click
-        Form66.Close()
-        Form66.Show()
+        Dim n As Integer = monnum
+        For i = 1 To 6
+            CallByName(Me, "mon" & ((n + i - 2) Mod 12 + 1), CallType.Method)
+            mondai(1 + (i - 1) * 10) = monst(1)
+            monkotas(1 + (i - 1) * 10) = mkota(1)
+            For k = 2 To 9
+                monstkota((i - 1) * 10 + k) = stkota(k)
+                moniti((i - 1) * 10 + k) = miti(k)
+            Next
+        Next
+        Form62.Close()
+        Form62.Show()
+        Form63.Close()
+        Form63.Show()
     End Sub
 End Class
