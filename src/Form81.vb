@@ -32,7 +32,9 @@ Public Class Form81
     ''' pointed at a question screen's bitmap.
     ''' </summary>
     Public pic As New Bitmap(600, 600)
-    Dim pg As Graphics = Graphics.FromImage(pic)
+    ' A Graphics does not keep its bitmap alive under Mono, so pg's bitmap is held here too.
+    Dim pgimg As Bitmap = pic
+    Dim pg As Graphics = Graphics.FromImage(pgimg)
 
     Private Sub TextBox_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress, TextBox2.KeyPress, TextBox1.KeyPress
         ' Only the digits 0–9 and Backspace get through. Every other typed character is marked

@@ -28,7 +28,9 @@ Public Class Form91
     ''' after pic is given a source form's bitmap for 問5.
     ''' </summary>
     Public pic As New Bitmap(600, 600)
-    Dim pg As Graphics = Graphics.FromImage(pic)
+    ' A Graphics does not keep its bitmap alive under Mono, so pg's bitmap is held here too.
+    Dim pgimg As Bitmap = pic
+    Dim pg As Graphics = Graphics.FromImage(pgimg)
     ''' <summary>
     ''' Only 0 to 9 and Backspace reach the five boxes. Every other typed character, Enter included,
     ''' is dropped by setting Handled.

@@ -52,6 +52,8 @@ Public Module UI
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
             f.Close()
         Next
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
     End Sub
 End Module
 

@@ -68,6 +68,16 @@ Public Class ZQSelectTests
     End Sub
 
     <Fact>
+    Public Sub ASecondPrintAfterACollectionReopensTheSheets()
+        Dim f = Select3("112", "303", "412")
+        f.Button1.PerformClick()
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        f.Button1.PerformClick()
+        Assert.True(Ink(App.Forms.Form82, "PictureBox1") > 0)
+    End Sub
+
+    <Fact>
     Public Sub AnEmptyOrOutOfRangeBoxGivesAMessage()
         Dim f = Select3("", "202", "303")
         Assert.Equal(1, Messages(Sub() f.Button1.PerformClick()))
