@@ -1,35 +1,4 @@
 Public Class SQ1Tests
-    ''' <summary>
-    ''' Value of an answer in gyou2's marks: a sum of terms c&amp;b&amp;, #c√b/d#, #p/q# and plain
-    ''' integers, each with an optional sign (Æ, the ± mark, is passed over).
-    ''' </summary>
-    Shared Function Atai(s As String) As Double
-        Dim v As Double = 0
-        For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(s, "([+-]?)(?:#(\d*)√(\d+)/(\d+)#|#(\d+)/(\d+)#|(\d*)&(\d+)&|(\d+))")
-            Dim gr = m.Groups
-            Dim t As Double
-            If gr(3).Success Then
-                t = If(gr(2).Value = "", 1, CDbl(gr(2).Value)) * Math.Sqrt(gr(3).Value) / gr(4).Value
-            ElseIf gr(5).Success Then
-                t = gr(5).Value / gr(6).Value
-            ElseIf gr(8).Success Then
-                t = If(gr(7).Value = "", 1, CDbl(gr(7).Value)) * Math.Sqrt(gr(8).Value)
-            Else
-                t = gr(9).Value
-            End If
-            v += If(gr(1).Value = "-", -t, t)
-        Next
-        Return v
-    End Function
-
-    Shared Function DarkPixels(bmp As Bitmap, top As Integer) As Integer
-        For y = top To bmp.Height - 1 Step 2
-            For x = 0 To 800 Step 2
-                If bmp.GetPixel(x, y).R < 128 Then DarkPixels += 1
-            Next
-        Next
-    End Function
-
     <Fact>
     Public Sub ProblemButtonDrawsAProblemAndAnswerDrawsItsSteps()
         Dim f = App.Forms.form31

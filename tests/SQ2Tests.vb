@@ -1,23 +1,4 @@
 Public Class SQ2Tests
-    ''' <summary>
-    ''' Value of a term or sum in gyou2's marks: c&amp;b&amp; is c√b, plain integers count as they
-    ''' are, each with an optional sign. Units (ｃｍ) and ^ after them are passed over.
-    ''' </summary>
-    Shared Function Atai(s As String) As Double
-        For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(s, "([+-]?)(?:(\d*)&(\d+)&|(\d+))")
-            Dim t As Double = If(m.Groups(3).Success, If(m.Groups(2).Value = "", 1, CDbl(m.Groups(2).Value)) * Math.Sqrt(m.Groups(3).Value), CDbl(m.Groups(4).Value))
-            Atai += If(m.Groups(1).Value = "-", -t, t)
-        Next
-    End Function
-
-    Shared Function DarkPixels(bmp As Bitmap, top As Integer) As Integer
-        For y = top To bmp.Height - 1 Step 2
-            For x = 0 To 800 Step 2
-                If bmp.GetPixel(x, y).R < 128 Then DarkPixels += 1
-            Next
-        Next
-    End Function
-
     <Fact>
     Public Sub MenuButtonOpensForm61()
         App.Forms.Form1.Show()
