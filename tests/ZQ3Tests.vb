@@ -94,29 +94,4 @@ Public Class ZQ3Tests
             Next
         Next
     End Sub
-
-    ' Blanks (k) in the lines, the answers mkota(k) and the count the question states must agree;
-    ' every line needs its full-proof twin and a y below the last; every answer a place on the strip.
-    <Fact>
-    Public Sub EachProblemsBlanksAnswersAndLinesAgree()
-        For i = 0 To 11
-            Problems()(i).PerformClick()
-            Dim blanks As New List(Of Integer)
-            Dim lastY = 0
-            For l = 2 To 19
-                If f.monst(l) <> "" Then
-                    For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(f.monst(l), "\(\s*\(?\s*(\d+)\s*\)?\s*\)")
-                        blanks.Add(CInt(m.Groups(1).Value))
-                    Next
-                    Assert.True(f.stkota(l) <> "" And f.miti(l) > lastY, "problem " & (i + 1) & " line " & l)
-                    lastY = f.miti(l)
-                End If
-            Next
-            Dim answers = Enumerable.Range(1, 20).Where(Function(k) f.mkota(k) <> "").ToList()
-            Assert.Equal(answers, blanks.Distinct().OrderBy(Function(k) k).ToList())
-            Dim stated = System.Text.RegularExpressions.Regex.Match(f.monst(1), "(?:～|から)\((\d+)\)|～(\d+)")
-            Assert.Equal(answers.Count, CInt(stated.Groups(1).Value & stated.Groups(2).Value))
-            Assert.True(answers.All(Function(k) k <= 12 And f.itist(k) < 3000), "problem " & (i + 1))
-        Next
-    End Sub
 End Class

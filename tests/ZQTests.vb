@@ -86,6 +86,34 @@ Public Class ZQTests
         Assert.Equal(0, Ink(f, "PictureBox3"))
     End Sub
 
+    ' In every ZQ set, blanks (k) in the lines, the answers mkota(k) and the count the question
+    ' states agree; every line has its full-proof twin and a y below the last; every answer a
+    ' place on the strip.
+    <Theory, InlineData(1), InlineData(2), InlineData(3), InlineData(4)>
+    Public Sub EachProblemsBlanksAnswersAndLinesAgree(set_ As Integer)
+        Dim f As Object = {App.Forms.Form11, App.Forms.Form21, App.Forms.form41, App.Forms.Form51}(set_ - 1)
+        f.Show()
+        For i = 1 To 12
+            CallByName(f, "mon" & i, CallType.Method)
+            Dim blanks As New List(Of Integer)
+            Dim lastY = 0
+            For l = 2 To 19
+                If f.monst(l) <> "" Then
+                    For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(f.monst(l), "\(\s*\(?\s*(\d+)\s*\)?\s*\)")
+                        blanks.Add(CInt(m.Groups(1).Value))
+                    Next
+                    Assert.True(f.stkota(l) <> "" And f.miti(l) > lastY, "problem " & i & " line " & l)
+                    lastY = f.miti(l)
+                End If
+            Next
+            Dim answers = Enumerable.Range(1, 20).Where(Function(k) f.mkota(k) <> "").ToList()
+            Assert.Equal(answers, blanks.Distinct().OrderBy(Function(k) k).ToList())
+            Dim stated = System.Text.RegularExpressions.Regex.Match(f.monst(1), "(?:～|から)\((\d+)\)|～(\d+)")
+            Assert.Equal(answers.Count, CInt(stated.Groups(1).Value & stated.Groups(2).Value))
+            Assert.True(answers.All(Function(k) k <= 12 And f.itist(k) < 3000), "problem " & i)
+        Next
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseAll()
     End Sub
