@@ -4,6 +4,6 @@
 set -e
 DEBIAN_FRONTEND=noninteractive apt-get install -y -qq cups printer-driver-cups-pdf > /dev/null
 pgrep -x cupsd > /dev/null || cupsd
-sleep 1
+for i in $(seq 20); do lpstat -r | grep -qx "scheduler is running" && break; sleep 0.5; done
 lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
 lpadmin -d PDF
