@@ -18,11 +18,11 @@ Public Class Form61
     Dim rnd As New Random
     ''' <summary>
     ''' Set in syoki from RadioButton1, as the sheets set theirs on load: fonttype1 for text,
-    ''' fonttype2 for small digits, fonttype3 for letters.
+    ''' fonttype2 for small digits, fonttype3 for letters. Bold, as RadioButton1 starts, until then.
     ''' </summary>
-    Dim fonttype1 As Font
-    Dim fonttype2 As Font
-    Dim fonttype3 As Font
+    Dim fonttype1 As Font = fntb
+    Dim fonttype2 As Font = fnttb
+    Dim fonttype3 As Font = fntccb
     ''' <summary>
     ''' Square-free numbers the problems put under the root sign.
     ''' </summary>

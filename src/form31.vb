@@ -17,11 +17,11 @@ Public Class form31
     Dim rnd As New Random()
     ''' <summary>
     ''' Set in syoki from RadioButton1, as the sheets set theirs on load: fonttype1 for text,
-    ''' fonttype2 for small digits, fonttype3 for letters.
+    ''' fonttype2 for small digits, fonttype3 for letters. Bold, as RadioButton1 starts, until then.
     ''' </summary>
-    Dim fonttype1 As Font
-    Dim fonttype2 As Font
-    Dim fonttype3 As Font
+    Dim fonttype1 As Font = fntb
+    Dim fonttype2 As Font = fnttb
+    Dim fonttype3 As Font = fntccb
     ''' <summary>
     ''' Square-free numbers the problems put under the root sign.
     ''' </summary>
@@ -691,8 +691,9 @@ Public Class form31
         monst(1) = "　次の式を展開しなさい。　(&" & x & "&+" & p & ")(&" & x & "&-" & q & ")"
         stkota(2) = "=(&" & x & "&)^+(" & p & "-" & q & ")&" & x & "&-" & p & "×" & q
         stkota(3) = "=" & x & m & "-" & p * q
-        stkota(4) = "=" & x - p * q & m
         mkota(1) = x - p * q & m
+        If x = p * q Then mkota(1) = rutost(p - q, x)
+        stkota(4) = "=" & mkota(1)
         kaku()
     End Sub
     ''' <summary>

@@ -13,6 +13,16 @@ Public Class SQ1Tests
     End Sub
 
     <Fact>
+    Public Sub AnswerBeforeAnyProblemLeavesForm31AndForm61Open()
+        For Each f As Form In {New form31, New Form61}
+            f.Show()
+            Click(f, "Button13")
+            Assert.True(f.Visible)
+            f.Close()
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SixOfTheShownKindFillTheirSlotsAndForm34And35LoadThem()
         Dim f = App.Forms.form31
         f.Show()
@@ -66,14 +76,15 @@ Public Class SQ1Tests
 
     ''' <summary>
     ''' Each kind's answer has the value its question's numbers give, and its roots are simplified
-    ''' (kind 3 asks for one root and kind 11 keeps √n as it is).
+    ''' (kind 3 asks for one root and kind 11 keeps √n as it is), with no zero term. Kind 8 gives a
+    ''' zero term about once in 40 draws, so it is drawn more often.
     ''' </summary>
     <Theory>
     <InlineData(1)> <InlineData(2)> <InlineData(3)> <InlineData(4)> <InlineData(5)> <InlineData(6)>
     <InlineData(7)> <InlineData(8)> <InlineData(9)> <InlineData(10)> <InlineData(11)> <InlineData(12)>
     Public Sub EachKindsAnswerFollowsFromItsNumbers(kind As Integer)
         Dim f = App.Forms.form31
-        For r = 1 To 20
+        For r = 1 To If(kind = 8, 400, 20)
             CallByName(f, "mon" & kind, CallType.Method)
             Dim q As String = f.monst(1)
             Dim a As String = f.mkota(1)
@@ -111,6 +122,7 @@ Public Class SQ1Tests
                     e = Enumerable.Range(1, 100).First(Function(m) Math.Sqrt(n(0) * m) = Int(Math.Sqrt(n(0) * m)))
             End Select
             Assert.Equal(e, Atai(a), 9)
+            Assert.DoesNotMatch("^0[+-]", a)
             If kind <> 3 And kind <> 11 Then
                 For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(a, "[&√](\d+)")
                     Assert.DoesNotContain(Enumerable.Range(2, 30), Function(k) m.Groups(1).Value Mod (k * k) = 0)
