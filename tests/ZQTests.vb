@@ -88,11 +88,12 @@ Public Class ZQTests
 
     ' In every ZQ set, blanks (k) in the lines, the answers mkota(k) and the count the question
     ' states agree; every line has its full-proof twin and a y below the last; every answer a
-    ' place on the strip.
+    ' place on the strip; no two plain statements alike.
     <Theory, InlineData(1), InlineData(2), InlineData(3), InlineData(4)>
     Public Sub EachProblemsBlanksAnswersAndLinesAgree(set_ As Integer)
         Dim f As Object = {App.Forms.Form11, App.Forms.Form21, App.Forms.form41, App.Forms.Form51}(set_ - 1)
         f.Show()
+        Dim plain As New HashSet(Of String)
         For i = 1 To 12
             CallByName(f, "mon" & i, CallType.Method)
             Dim blanks As New List(Of Integer)
@@ -111,6 +112,7 @@ Public Class ZQTests
             Dim stated = System.Text.RegularExpressions.Regex.Match(f.monst(1), "(?:～|から)\((\d+)\)|～(\d+)")
             Assert.Equal(answers.Count, CInt(stated.Groups(1).Value & stated.Groups(2).Value))
             Assert.True(answers.All(Function(k) k <= 12 And f.itist(k) < 3000), "problem " & i)
+            If f.monst(20) <> "" Then Assert.True(plain.Add(f.monst(20)), "problem " & i)
         Next
     End Sub
 
