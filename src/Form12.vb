@@ -167,6 +167,8 @@ Public Class Form12
         g2.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g2.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img2, xx - 10, yy - 13, 30, bai)
+        g2.Dispose()
+        img2.Dispose()
     End Sub
 
     ''' <summary>
@@ -179,6 +181,8 @@ Public Class Form12
         g2.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g2.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img2, xx - 10, yy - 13, 30, bai)
+        g2.Dispose()
+        img2.Dispose()
     End Sub
 
     ''' <summary>
@@ -354,7 +358,7 @@ Public Class Form12
                 g.DrawString(sp, fonttype1, Brushes.Black, xx + tx + 3 + 0, yy + 0)
                 tx = tx + (sp.Length) * 16
                 y = y + sp.Length
-                g.DrawArc(pen1b, tx - (sp.Length) * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + tx - (sp.Length) * 8 - 8, yy - 2, 24, 10, 185, 170)
                 GoTo continue1
 
             End If
@@ -476,7 +480,7 @@ Public Class Form12
                                     End If
                                 End If
                             Next
-                            If tmpbunbo.IndexOf("√") > 0 Then
+                            If tmpbunbo.IndexOf("√") >= 0 Then
                                 g.DrawLine(pen1b, idx + bunbaix, yy - 12 + 1, idx + bunbaix + kx * 15 - 7, yy - 12 + 1)
                             End If
                             For j As Integer = 0 To tmpbunsi.Length - 1
@@ -679,6 +683,8 @@ continue1:
             st = st.Remove(0, 1)
 
         Next
+        g2.Dispose()
+        img2.Dispose()
 
 
     End Sub
@@ -700,7 +706,7 @@ continue1:
         y = 0
         Dim bunsu As Integer
         Dim ky As Integer
-        Dim idx, bunsp, sx, togen, bunbaix As Integer
+        Dim idx, bunsp, kx, sx, togen, bunbaix As Integer
         Dim tmpbunsi, tmpbunbo, sp, sp2 As String
 
         ' st is consumed one character per pass, with the same padding rule as in gyou2.
@@ -708,7 +714,7 @@ continue1:
             '○文末以外の処理
             '分数でなく、数値以外の文字列を表示
 
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + tx, yy - 6 + 2 + 0)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     tx = tx + 22
@@ -817,7 +823,7 @@ continue1:
                 g3.DrawString(sp, fonttype1, Brushes.Black, xx + tx + 3 + 0, yy + 0)
                 tx = tx + (sp.Length) * 16
                 y = y + sp.Length
-                g3.DrawArc(pen1b, tx - (sp.Length) * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + tx - (sp.Length) * 8 - 8, yy - 2, 24, 10, 185, 170)
                 GoTo continue2
 
             End If
@@ -889,11 +895,13 @@ continue1:
                             bunsp = 0
                             For j As Integer = 0 To tmpbunbo.Length - 1
                                 If (tmpbunbo.Substring(j, 1) = "√") Then
-                                    g3.DrawString("√", fonttype1, Brushes.Black, tmpx, yy - 12)
+                                    g3.DrawString("√", fonttype1, Brushes.Black, tmpx + bunbaix, yy - 12)
                                     sx = tmpx + 15 + 5
                                     tmpx = tmpx + 15 + 2
                                     ky = 6
                                     bunsp = 2
+                                    idx = tmpx
+                                    kx = tmpbunbo.Length - tmpbunbo.IndexOf("√")
 
                                 ElseIf (tmpbunbo.Substring(j, 1) = "Æ") Then
                                     g3.DrawString("+", fonttype1, Brushes.Black, tmpx + bunbaix, yy - 14)
@@ -917,6 +925,9 @@ continue1:
                                     End If
                                 End If
                             Next
+                            If tmpbunbo.IndexOf("√") >= 0 Then
+                                g3.DrawLine(pen1b, idx + bunbaix, yy - 12 + 1, idx + bunbaix + kx * 15 - 7, yy - 12 + 1)
+                            End If
                             For j As Integer = 0 To tmpbunsi.Length - 1
                                 If tmpbunsi.Substring(j, 1) >= "a" And tmpbunsi.Substring(j, 1) <= "z" Then
                                     g3.DrawString(tmpbunsi.Substring(j, 1), fonttype3, Brushes.Black, xx + tx + 5 + 15 * (j), 23 + yy - 12 - 5 + 2)
@@ -1037,6 +1048,8 @@ continue2:
             st = st.Remove(0, 1)
 
         Next
+        g2.Dispose()
+        img2.Dispose()
 
 
 
