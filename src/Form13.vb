@@ -264,7 +264,7 @@ Public Class Form13
                 g.DrawString(ka2, fonttype1, Brushes.Black, xx + g0 + 3, yy)
                 g0 = g0 + ka2.Length * 16
                 gg = gg + ka2.Length
-                g.DrawArc(pen1b, g0 - ka2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + g0 - ka2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, xx + g0 + 3, yy - 2)
                 g.DrawString("-", fonttype1, Brushes.Black, xx + g0 + 3, yy + 8)
@@ -343,7 +343,7 @@ Public Class Form13
                     Next
                     ' ny is the count of characters from the √ to the end of the numerator, each
                     ' taken as 15 px, which sets the length of the overline.
-                    If ka1.IndexOf("√") > 0 Then
+                    If ka1.IndexOf("√") >= 0 Then
                         g.DrawLine(pen1b, nx + g2, yy - 11, nx + g2 + 15 * ny - 7, yy - 11)
                     End If
                     For i = 0 To ka2.Length - 1
@@ -486,6 +486,8 @@ Public Class Form13
             ' branches already took.
             st = st.Remove(0, 1)
         Next
+        kg.Dispose()
+        kako.Dispose()
     End Sub
 
     ''' <summary>
@@ -504,7 +506,7 @@ Public Class Form13
         g0 = 0
         gg = 0
         For ii = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, ii) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + g0, yy - 6 + 2)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     g0 = g0 + 22
@@ -579,7 +581,7 @@ Public Class Form13
                 g3.DrawString(ka2, fonttype1, Brushes.Black, xx + g0 + 3, yy)
                 g0 = g0 + ka2.Length * 16
                 gg = gg + ka2.Length
-                g3.DrawArc(pen1b, g0 - ka2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + g0 - ka2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + g0 + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + g0 + 3, yy + 8)
@@ -625,7 +627,7 @@ Public Class Form13
                     gh1 = 0
                     For i = 0 To ka1.Length - 1
                         If ka1.Substring(i, 1) = "√" Then
-                            g3.DrawString("√", fonttype1, Brushes.Black, g4, yy - 12)
+                            g3.DrawString("√", fonttype1, Brushes.Black, g4 + g2, yy - 12)
                             ga = g4 + 15 + 5
                             g4 = g4 + 15 + 2
                             g7 = 6
