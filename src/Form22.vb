@@ -146,6 +146,8 @@ Public Class Form22
         sg.FillRectangle(Brushes.White, 0, 0, 30, 60)
         sg.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(sy, xx - 10, yy - 13, 30, bai)
+        sg.Dispose()
+        sy.Dispose()
 
     End Sub
     ''' <summary>
@@ -157,6 +159,8 @@ Public Class Form22
         sg.FillRectangle(Brushes.White, 0, 0, 30, 60)
         sg.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(sy, xx - 10, yy - 13, 30, bai)
+        sg.Dispose()
+        sy.Dispose()
 
     End Sub
     ''' <summary>
@@ -281,7 +285,7 @@ Public Class Form22
                 ' The arc starts at 185° and sweeps 170°. With GDI+ angles running clockwise and y
                 ' pointing down, that is the upper half of a 24x10 ellipse, drawn at the top edge
                 ' of the text.
-                g.DrawArc(pen1b, s - kkd.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + s - kkd.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 ' Æ stacks + over a - drawn 10 px lower to form one ± sign.
                 g.DrawString("+", fonttype1, Brushes.Black, xx + s + 3, yy - 2)
@@ -515,6 +519,8 @@ Public Class Form22
             End If
             st = st.Remove(0, 1)
         Next
+        sg.Dispose()
+        sy.Dispose()
 
     End Sub
 
@@ -654,7 +660,7 @@ Public Class Form22
                         kkp = 0
                         For z As Integer = 0 To kk.Length - 1
                             If kk.Substring(z, 1) = "√" Then
-                                g3.DrawString("√", fonttype1, Brushes.Black, gy, yy - 12)
+                                g3.DrawString("√", fonttype1, Brushes.Black, gy + h, yy - 12)
                                 gg = gy + 15 + 5
                                 gy += 15 + 2
                                 flg = 6
@@ -773,6 +779,8 @@ Public Class Form22
             End If
             st = st.Remove(0, 1)
         Next
+        sg.Dispose()
+        sy.Dispose()
     End Sub
     Private Sub PictureBox1_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseClick
         Dim result As DialogResult = MessageBox.Show("クリックボードにコピーしますか？",
