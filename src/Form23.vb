@@ -274,7 +274,7 @@ Public Class Form23
                 g.DrawString(ca, fonttype1, Brushes.Black, xx + ab + 3, yy)
                 ab = ab + ca.Length * 16
                 ac = ac + ca.Length
-                g.DrawArc(pen1b, ab - ca.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + ab - ca.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 ' A + drawn 10 px above a - forms the plus-minus sign.
                 g.DrawString("+", fonttype1, Brushes.Black, xx + ab + 3, yy - 2)
@@ -346,7 +346,7 @@ Public Class Form23
                         End If
                         Continue For
                     Next
-                    If at.IndexOf("√") > 0 Then g.DrawLine(pen1b, as8 + qp, yy - 11, as8 + qp + 15 * as9 - 7, yy - 11)
+                    If at.IndexOf("√") >= 0 Then g.DrawLine(pen1b, as8 + qp, yy - 11, as8 + qp + 15 * as9 - 7, yy - 11)
 
                     For i As Integer = 0 To at2.Length - 1
                         If at2.Substring(i, 1) >= "a" And at2.Substring(i, 1) <= "z" Then g.DrawString(at2.Substring(i, 1), fonttype3, Brushes.Black, xx + ab + 5 + 15 * i, 23 + yy - 12 - 5 + 2) : Continue For
@@ -462,6 +462,7 @@ Public Class Form23
             End If
             st = st.Remove(0, 1)
         Next
+        kg.Dispose() : kimg.Dispose()
     End Sub
 
     ''' <summary>
