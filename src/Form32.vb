@@ -314,7 +314,7 @@ Public Class form32
                 g.DrawString(taku1, fonttype1, Brushes.Black, xx + yoko + 3, yy)
                 yoko = yoko + taku1.Length * 16
                 hako = hako + taku1.Length
-                g.DrawArc(pen1b, yoko - taku1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + yoko - taku1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, xx + yoko + 3, yy - 2)
                 g.DrawString("-", fonttype1, Brushes.Black, xx + yoko + 3, yy + 8)
@@ -336,7 +336,7 @@ Public Class form32
                 gc.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gc.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(tempBmp, xx + yoko + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + yoko + 17, yy - 12, xx + yoko + 25, yy)
+                g.FillRectangle(Brushes.White, xx + yoko + 17, yy - 12, 8, 12)
                 yoko = yoko + 13
                 hako = hako + 1
                 rutoflg = True
@@ -411,7 +411,7 @@ Public Class form32
                                     End If
                                 End If
                             Next
-                            If taku1.IndexOf("√") > 0 Then
+                            If taku1.IndexOf("√") >= 0 Then
                                 g.DrawLine(pen1b, rutoxx2 + sapo1, yy - 11, rutoxx2 + sapo1 + 15 * rutoL - 7, yy - 11)
                             End If
                             For k = 0 To taku2.Length - 1
@@ -570,6 +570,8 @@ Public Class form32
             ' above still sees the next character.
             st = st.Remove(0, 1)
         Next
+        gc.Dispose()
+        tempBmp.Dispose()
     End Sub
     ''' <summary>
     ''' This uses the same layout rules as gyou2 but draws onto g3, the 300x600 img3. A change to
@@ -714,7 +716,7 @@ Public Class form32
                 g3.DrawString(taku1, fonttype1, Brushes.Black, xx + yoko + 3, yy)
                 yoko = yoko + taku1.Length * 16
                 hako = hako + taku1.Length
-                g3.DrawArc(pen1b, yoko - taku1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + yoko - taku1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + yoko + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + yoko + 3, yy + 8)
@@ -736,7 +738,7 @@ Public Class form32
                 gc.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gc.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(tempBmp, xx + yoko + 5, yy - 12, 50, 180)
-                g3.FillRectangle(Brushes.White, xx + yoko + 17, yy - 12, xx + yoko + 25, yy)
+                g3.FillRectangle(Brushes.White, xx + yoko + 17, yy - 12, 8, 12)
                 yoko = yoko + 13
                 hako = hako + 1
                 rutoflg = True
@@ -800,7 +802,7 @@ Public Class form32
                                     End If
                                 End If
                             Next
-                            If taku1.IndexOf("√") > 0 Then
+                            If taku1.IndexOf("√") >= 0 Then
                                 g3.DrawLine(pen1b, rutoxx2 + sapo1, yy - 11, rutoxx2 + sapo1 + 15 * rutoL - 7, yy - 11)
                             End If
                             For k = 0 To taku2.Length - 1
