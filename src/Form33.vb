@@ -144,6 +144,8 @@ Public Class form33
         g5.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g5.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img5, xx - 10, yy - 13, 30, bai)
+        g5.Dispose()
+        img5.Dispose()
     End Sub
 
     Public Sub gkakko(ByVal xx As Integer, ByVal yy As Integer, ByVal bai As Integer)
@@ -152,6 +154,8 @@ Public Class form33
         g5.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g5.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img5, xx - 10, yy - 13, 30, bai)
+        g5.Dispose()
+        img5.Dispose()
     End Sub
 
 
@@ -328,7 +332,7 @@ Public Class form33
                 i = i + stt1.Length
 
 
-                g.DrawArc(pen1b, x - stt1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + x - stt1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
 
             ElseIf Strings.Left(st, 1) = "Æ" Then
@@ -357,7 +361,7 @@ Public Class form33
                 g9.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g9.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(img9, xx + x + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + x + 17, yy - 12, xx + x + 25, yy)
+                g.FillRectangle(Brushes.White, xx + x + 17, yy - 12, 8, 12)
 
                 x = x + 13
                 i = i + 1
@@ -435,7 +439,7 @@ Public Class form33
                                     End If
                                 End If
                             Next
-                            If stt1.IndexOf("√") > 0 Then
+                            If stt1.IndexOf("√") >= 0 Then
 
                                 '線の長さ
                                 g.DrawLine(pen1b, l1 + sf, yy - 11, l1 + sf + 15 * l2 - 7, yy - 11)
@@ -609,6 +613,8 @@ Public Class form33
             st = st.Remove(0, 1)
 
         Next y
+        g9.Dispose()
+        img9.Dispose()
 
     End Sub
     ''' <summary>
@@ -768,7 +774,7 @@ Public Class form33
                 i = i + stt1.Length
 
 
-                g3.DrawArc(pen1b, x - stt1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + x - stt1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
 
             ElseIf Strings.Left(st, 1) = "Æ" Then
@@ -793,7 +799,7 @@ Public Class form33
                 g9.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g9.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(img9, xx + x + 5, yy - 12, 50, 180)
-                g3.FillRectangle(Brushes.White, xx + x + 17, yy - 12, xx + x + 25, yy)
+                g3.FillRectangle(Brushes.White, xx + x + 17, yy - 12, 8, 12)
 
                 x = x + 13
                 i = i + 1
@@ -858,7 +864,7 @@ Public Class form33
                                     End If
                                 End If
                             Next
-                            If stt1.IndexOf("√") > 0 Then
+                            If stt1.IndexOf("√") >= 0 Then
 
                                 '線の長さ
                                 g3.DrawLine(pen1b, l1 + sf, yy - 11, l1 + sf + 15 * l2 - 7, yy - 11)
@@ -1008,6 +1014,8 @@ Public Class form33
             st = st.Remove(0, 1)
 
         Next y
+        g9.Dispose()
+        img9.Dispose()
 
     End Sub
 
