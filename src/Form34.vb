@@ -140,6 +140,8 @@ Public Class Form34
         g5.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g5.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img5, xx - 10, yy - 13, 30, bai)
+        g5.Dispose()
+        img5.Dispose()
     End Sub
     ''' <summary>
     ''' Same brace as kakko, drawn onto the sheet g instead of g3.
@@ -353,7 +355,7 @@ Public Class Form34
                                                 g.DrawString(stt, fonttype1, Brushes.Black, xx + w + 3, yy)
                                                 w = w + stt.Length * 16
                                                 i = i + stt.Length
-                                                g.DrawArc(pen1b, w - stt.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                                                g.DrawArc(pen1b, xx + w - stt.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
                                                 GoTo 5000
                                             Else
                                                 ' 'Æ' stacks '+' over '-' 10 px apart in one 17 px
@@ -387,7 +389,7 @@ Public Class Form34
                                                                     g5.FillRectangle(Brushes.White, 0, 0, 50, 100)
                                                                     g5.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                                                                     g.DrawImage(img5, xx + w + 5, yy - 12, 50, 180)
-                                                                    g.FillRectangle(Brushes.White, xx + w + 17, yy - 12, xx + w + 25, yy)
+                                                                    g.FillRectangle(Brushes.White, xx + w + 17, yy - 12, 8, 12)
                                                                     w = w + 13
                                                                     i = i + 1
                                                                     ' '¶' draws a √ stretched from the 50 x 100 tile to
@@ -481,7 +483,7 @@ Public Class Form34
                                                                             ' character after the √ was placed and runs 15 px
                                                                             ' for each character from the √ to the end of the
                                                                             ' numerator, less 7.
-                                                                            If st1.IndexOf("√") > 0 Then
+                                                                            If st1.IndexOf("√") >= 0 Then
                                                                                 g.DrawLine(pen1b, ww3 + ww1, yy - 11, ww3 + ww1 + 15 * ww4 - 7, yy - 11)
                                                                             End If
                                                                             ' Denominator characters sit on a fixed 15 px step
@@ -702,6 +704,8 @@ Public Class Form34
             ' character, or the closing marker, at the front for this line to remove.
             st = st.Remove(0, 1)
         Next z
+        g5.Dispose()
+        img5.Dispose()
     End Sub
     '問題行の表示-----------------------------------------------------------
     Public Sub gyou23(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer) '式を書く
@@ -849,7 +853,7 @@ Public Class Form34
                                                 g3.DrawString(stt, fonttype1, Brushes.Black, xx + w + 3, yy)
                                                 w = w + stt.Length * 16
                                                 i = i + stt.Length
-                                                g3.DrawArc(pen1b, w - stt.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                                                g3.DrawArc(pen1b, xx + w - stt.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
                                                 GoTo 5000
                                             Else
                                                 If Microsoft.VisualBasic.Left(st, 1) = "Æ" Then
@@ -877,7 +881,7 @@ Public Class Form34
                                                                     g5.FillRectangle(Brushes.White, 0, 0, 50, 100)
                                                                     g5.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                                                                     g3.DrawImage(img5, xx + w + 5, yy - 12, 50, 180)
-                                                                    g3.FillRectangle(Brushes.White, xx + w + 17, yy - 12, xx + w + 25, yy)
+                                                                    g3.FillRectangle(Brushes.White, xx + w + 17, yy - 12, 8, 12)
                                                                     w = w + 13
                                                                     i = i + 1
                                                                     txs2 = True : j = xx + w + 3
@@ -945,7 +949,7 @@ Public Class Form34
                                                                                     End If
                                                                                 End If
                                                                             Next
-                                                                            If st1.IndexOf("√") > 0 Then
+                                                                            If st1.IndexOf("√") >= 0 Then
                                                                                 g3.DrawLine(pen1b, ww3 + ww1, yy - 11, ww3 + ww1 + 15 * ww4 - 7, yy - 11)
                                                                             End If
                                                                             For z2 = 0 To st2.Length - 1
@@ -1109,6 +1113,8 @@ Public Class Form34
             ' Must stay the last step of the pass, for the same reason as in gyou2.
             st = st.Remove(0, 1)
         Next z
+        g5.Dispose()
+        img5.Dispose()
     End Sub
     ''' <summary>
     ''' Clicking the sheet offers to copy it to the clipboard as an image.
