@@ -190,6 +190,8 @@ Public Class form35
         gh.FillRectangle(Brushes.White, 0, 0, 30, 60)
         gh.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(pickako, xx - 10, yy - 13, 30, bai)
+        gh.Dispose()
+        pickako.Dispose()
 
     End Sub
     ''' <summary>
@@ -202,6 +204,8 @@ Public Class form35
         gh.FillRectangle(Brushes.White, 0, 0, 30, 60)
         gh.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(pickako, xx - 10, yy - 13, 30, bai)
+        gh.Dispose()
+        pickako.Dispose()
 
     End Sub
 
@@ -409,7 +413,7 @@ Public Class form35
                 sk = sk + gtr.Length
                 ' Draws a short arc over the run. The angles from 185 to 355 degrees cover the top
                 ' of the ellipse.
-                g.DrawArc(pen1b, sx - gtr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + sx - gtr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, xx + sx + 3, yy - 2)
@@ -435,7 +439,7 @@ Public Class form35
                 gh.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gh.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(pickako, xx + sx + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + sx + 17, yy - 12, xx + sx + 25, yy)
+                g.FillRectangle(Brushes.White, xx + sx + 17, yy - 12, 8, 12)
 
 
                 sx = sx + 13
@@ -698,6 +702,8 @@ Public Class form35
             End If
             st = st.Remove(0, 1)
         Next
+        gh.Dispose()
+        pickako.Dispose()
 
     End Sub
     ''' <summary>
@@ -882,7 +888,7 @@ Public Class form35
                 g3.DrawString(gtr, fonttype1, Brushes.Black, xx + sx + 3, yy)
                 sx = sx + gtr.Length * 16
                 sk = sk + gtr.Length
-                g3.DrawArc(pen1b, sx - gtr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + sx - gtr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + sx + 3, yy - 2)
@@ -908,7 +914,7 @@ Public Class form35
                 gh.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gh.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(pickako, xx + sx + 5, yy - 12, 50, 180)
-                g3.FillRectangle(Brushes.White, xx + sx + 17, yy - 12, xx + sx + 25, yy)
+                g3.FillRectangle(Brushes.White, xx + sx + 17, yy - 12, 8, 12)
 
 
                 sx = sx + 13
