@@ -443,11 +443,11 @@ Public Class Form52
                                                                                                     End If
                                                                                                 End If
                                                                                             Next
-                                                                                            ' In this branch the overline is drawn only when √
-                                                                                            ' is not the first numerator character. It starts at
+                                                                                            ' In this branch the overline is drawn whenever the
+                                                                                            ' numerator holds a √. It starts at
                                                                                             ' rsta and spans 15 px for each of the rlen
                                                                                             ' characters from the √ to the end, less 7.
-                                                                                            If roots.IndexOf("√") > 0 Then
+                                                                                            If roots.IndexOf("√") >= 0 Then
                                                                                                 g.DrawLine(pen1b, rsta + rplus, yy - 11, rsta + rplus + 15 * rlen - 7, yy - 11)
                                                                                             End If
                                                                                             For j As Integer = 0 To backs.Length - 1
@@ -645,6 +645,8 @@ Public Class Form52
             End If
             st = st.Remove(0, 1)
         Next
+        g3.Dispose()
+        img3.Dispose()
     End Sub
     ''' <summary>
     ''' Same markup and the same fixed-pass and wrap rules as gyou2, but drawn through the field g3
@@ -663,7 +665,7 @@ Public Class Form52
         sb = 0
         sum = 0
         For i As Integer = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + sb, yy - 6 + 2)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     sb = sb + 22
