@@ -138,6 +138,8 @@ Public Class Form62
         g.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img2, xx - 10, yy - 13, 30, bai)
+        g.Dispose()
+        img2.Dispose()
     End Sub
     ''' <summary>
     ''' Same as kakko but onto the page through the field g. The local Graphics is named g1 so it
@@ -333,7 +335,7 @@ Public Class Form62
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(img2, xx + kazu + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + kazu + 17, yy - 12, xx + kazu + 25, yy)
+                g.FillRectangle(Brushes.White, xx + kazu + 17, yy - 12, 8, 12)
                 kazu = kazu + 13
                 kazu1 = kazu1 + 1
                 root = True
@@ -403,9 +405,9 @@ Public Class Form62
                                 End If
                             Next row4
                             ' In this branch the overbar runs 15 px per character from just after
-                            ' the √ to the end of the numerator. It is drawn only when √ is not
-                            ' the first numerator character.
-                            If nokori.IndexOf("√") > 0 Then
+                            ' the √ to the end of the numerator. It is drawn whenever the
+                            ' numerator holds a √.
+                            If nokori.IndexOf("√") >= 0 Then
                                 g.DrawLine(pen1b, txt1a + jj1, yy - 11, txt1a + jj1 + 15 * txt2a - 7, yy - 11)
                             End If
                             For row5 = 0 To (taihi.Length - 1)
@@ -562,6 +564,8 @@ Public Class Form62
 
             st = st.Remove(0, 1)
         Next row
+        g1.Dispose()
+        img2.Dispose()
     End Sub
     ''' <summary>
     ''' Line for line the same layout as gyou2, but drawn through g3 onto the 300x600 img3 instead
@@ -728,7 +732,7 @@ Public Class Form62
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(img2, xx + kazu + 5, yy - 12, 50, 180)
-                g3.FillRectangle(Brushes.White, xx + kazu + 17, yy - 12, xx + kazu + 25, yy)
+                g3.FillRectangle(Brushes.White, xx + kazu + 17, yy - 12, 8, 12)
                 kazu = kazu + 13
                 kazu1 = kazu1 + 1
                 root = True
@@ -789,7 +793,7 @@ Public Class Form62
                                     End If
                                 End If
                             Next row4
-                            If nokori.IndexOf("√") > 0 Then
+                            If nokori.IndexOf("√") >= 0 Then
                                 g3.DrawLine(pen1b, txt1a + jj1, yy - 11, txt1a + jj1 + 15 * txt2a - 7, yy - 11)
                             End If
                             For row5 = 0 To (taihi.Length - 1)
@@ -926,6 +930,8 @@ Public Class Form62
 
             st = st.Remove(0, 1)
         Next row
+        g1.Dispose()
+        img2.Dispose()
     End Sub
     Private Sub PictureBox1_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles PictureBox1.MouseClick
         Dim result As DialogResult = MessageBox.Show("クリックボードにコピーしますか？",
