@@ -311,7 +311,7 @@ Public Class Form63
                 x6 = x6 + rt.Length
                 ' GDI+ measures arc angles clockwise from the x-axis, so start 185 with sweep 170
                 ' draws the upper half of a 24x10 ellipse, a small arc above the text.
-                g.DrawArc(pen1b, x1 - rt.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + x1 - rt.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 ' Æ stacks + 2 px above and - 8 px below the row position to form ±.
                 g.DrawString("+", fonttype1, Brushes.Black, xx + x1 + 3, yy - 2)
@@ -339,7 +339,7 @@ Public Class Form63
                 gc.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gc.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(imgc, xx + x1 + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + x1 + 17, yy - 12, xx + x1 + 25, yy)
+                g.FillRectangle(Brushes.White, xx + x1 + 17, yy - 12, 8, 12)
                 x1 = x1 + 13
                 x6 = x6 + 1
                 root = True
@@ -574,6 +574,8 @@ Public Class Form63
             End If
             st = st.Remove(0, 1)
         Next
+        gc.Dispose()
+        imgc.Dispose()
     End Sub
     ''' <summary>
     ''' gyou23 repeats gyou2 line for line but draws on g3 instead of the sheet, so a change to the
@@ -717,7 +719,7 @@ Public Class Form63
                 g3.DrawString(rt, fonttype1, Brushes.Black, xx + x1 + 3, yy)
                 x1 = x1 + rt.Length * 16
                 x6 = x6 + rt.Length
-                g3.DrawArc(pen1b, x1 - rt.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + x1 - rt.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + x1 + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + x1 + 3, yy + 8)
@@ -740,7 +742,7 @@ Public Class Form63
                 gc.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gc.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(imgc, xx + x1 + 5, yy - 12, 50, 180)
-                g3.FillRectangle(Brushes.White, xx + x1 + 17, yy - 12, xx + x1 + 25, yy)
+                g3.FillRectangle(Brushes.White, xx + x1 + 17, yy - 12, 8, 12)
                 x1 = x1 + 13
                 x6 = x6 + 1
                 root = True
