@@ -152,6 +152,8 @@ Public Class Form64
         hg.FillRectangle(Brushes.White, 0, 0, 30, 60)
         hg.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(bmp, xx - 10, yy - 13, 30, bai)
+        hg.Dispose()
+        bmp.Dispose()
 
     End Sub
 
@@ -165,6 +167,8 @@ Public Class Form64
         hg.FillRectangle(Brushes.White, 0, 0, 30, 60)
         hg.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(bmp, xx - 10, yy - 13, 30, bai)
+        hg.Dispose()
+        bmp.Dispose()
 
     End Sub
 
@@ -333,7 +337,7 @@ Public Class Form64
                 g.DrawString(ue, fonttype1, Brushes.Black, xx + x + 3, yy)
                 x = x + ue.Length * 16
                 y = y + ue.Length
-                g.DrawArc(pen1b, x - ue.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + x - ue.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
             ElseIf Strings.Left(st, 1) = "Æ" Then 'ユニコード
                 ' ± is built from a + drawn over a - set 10 px lower.
@@ -357,7 +361,7 @@ Public Class Form64
                 hg.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 hg.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(bmp, xx + x + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + x + 17, yy - 12, xx + x + 25, yy)
+                g.FillRectangle(Brushes.White, xx + x + 17, yy - 12, 8, 12)
                 x = x + 13
                 y = y + 1
                 henkaku = True
@@ -434,7 +438,7 @@ Public Class Form64
                                 End If
                             Next
 
-                            If ue.IndexOf("√") > 0 Then
+                            If ue.IndexOf("√") >= 0 Then
                                 g.DrawLine(pen1b, xx1 + c, yy - 11, xx1 + c + 15 * yy1 - 7, yy - 11) '上線
                             End If
 
@@ -598,6 +602,8 @@ Public Class Form64
             ' the front so that this line removes it.
             st = st.Remove(0, 1)
         Next
+        hg.Dispose()
+        bmp.Dispose()
 
     End Sub
 
@@ -748,7 +754,7 @@ Public Class Form64
                 g3.DrawString(ue, fonttype1, Brushes.Black, xx + x + 3, yy)
                 x = x + ue.Length * 16
                 y = y + ue.Length
-                g3.DrawArc(pen1b, x - ue.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + x - ue.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
             ElseIf Strings.Left(st, 1) = "Æ" Then 'ユニコード
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + x + 3, yy - 2)
@@ -771,7 +777,7 @@ Public Class Form64
                 hg.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 hg.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(bmp, xx + x + 5, yy - 12, 50, 180)
-                g3.FillRectangle(Brushes.White, xx + x + 17, yy - 12, xx + x + 25, yy)
+                g3.FillRectangle(Brushes.White, xx + x + 17, yy - 12, 8, 12)
                 x = x + 13
                 y = y + 1
                 henkaku = True
@@ -833,7 +839,7 @@ Public Class Form64
                                 End If
                             Next
 
-                            If ue.IndexOf("√") > 0 Then
+                            If ue.IndexOf("√") >= 0 Then
                                 g3.DrawLine(pen1b, xx1 + c, yy - 11, xx1 + c + 15 * yy1 - 7, yy - 11) '上線
                             End If
 
@@ -971,6 +977,8 @@ Public Class Form64
             End If
             st = st.Remove(0, 1)
         Next
+        hg.Dispose()
+        bmp.Dispose()
 
     End Sub
 
