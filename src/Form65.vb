@@ -174,6 +174,8 @@ Public Class Form65
         g4.DrawString("{", fntc, Brushes.Black, 0, 0)
 
         g3.DrawImage(img4, xx - 10, yy - 13, 30, bai) '中心座標指定
+        g4.Dispose()
+        img4.Dispose()
 
     End Sub
     ''' <summary>
@@ -186,6 +188,8 @@ Public Class Form65
         g4.DrawString("{", fntc, Brushes.Black, 0, 0)
 
         g.DrawImage(img4, xx - 10, yy - 13, 30, bai) '中心座標指定
+        g4.Dispose()
+        img4.Dispose()
 
     End Sub
     ''' <summary>
@@ -379,7 +383,7 @@ Public Class Form65
                     cnt1 = cnt1 + skk.Length
                     ' The arc starts at 185° and sweeps 170°, which is the upper half of a 24 × 10
                     ' ellipse, so it bulges upward.
-                    g.DrawArc(pen1b, xp - skk.Length * 8 - 8, yy - 2, 24, 10, 185, 170)    '＼書き込み
+                    g.DrawArc(pen1b, xx + xp - skk.Length * 8 - 8, yy - 2, 24, 10, 185, 170)    '＼書き込み
                 ElseIf Strings.Left(st, 1) = "Æ" Then    '＋ー
                     ' Æ stacks + over -, 10 px apart, as a single 17 px item.
                     g.DrawString("+", fonttype1, Brushes.Black, (xx + xp + 3), yy - 2)   '書き込み
@@ -402,7 +406,7 @@ Public Class Form65
                     gpp4.FillRectangle(Brushes.White, 0, 0, 50, 100)
                     gpp4.DrawString("√", fonttype1, Brushes.Black, -7, 0)   '書き込み
                     g.DrawImage(app4, xx + xp + 5, yy - 12, 50, 180)   '書き込み
-                    g.FillRectangle(Brushes.White, xx + xp + 17, yy - 12, xx + xp + 25, yy)
+                    g.FillRectangle(Brushes.White, xx + xp + 17, yy - 12, 8, 12)
                     xp = xp + 13
                     cnt1 = cnt1 + 1
                     hbar = True      '.根号が始まる印
@@ -480,9 +484,9 @@ Public Class Form65
                                         End If
                                     End If
                                 Next ie
-                                ' Here only a root that is not the first character of the top row
-                                ' gets an overbar, since IndexOf returns 0 for a leading √.
-                                If hz.IndexOf("√") > 0 Then
+                                ' Here a root anywhere in the top row gets an overbar; IndexOf
+                                ' returns -1 when there is no √.
+                                If hz.IndexOf("√") >= 0 Then
                                     g.DrawLine(pen1b, Hx1 + lx1, yy - 11, Hx1 + lx1 + (15 * Hx2) - 7, yy - 11) '上棒
                                 End If
                                 For ie = 0 To hy.Length - 1       'データーの数分繰り返す
@@ -648,6 +652,8 @@ Public Class Form65
             End If
             st = st.Remove(0, 1)
         Next i
+        gpp4.Dispose()
+        app4.Dispose()
     End Sub
     ''' <summary>
     ''' Same layout rules as gyou2, but drawn on img3 through g3.
@@ -809,7 +815,7 @@ Public Class Form65
                     g3.DrawString(skk, fonttype1, Brushes.Black, xx + xp + 3, yy)   '書き込み
                     xp = xp + skk.Length * 16
                     cnt1 = cnt1 + skk.Length
-                    g3.DrawArc(pen1b, xp - skk.Length * 8 - 8, yy - 2, 24, 10, 185, 170)    '＼書き込み
+                    g3.DrawArc(pen1b, xx + xp - skk.Length * 8 - 8, yy - 2, 24, 10, 185, 170)    '＼書き込み
                 ElseIf Strings.Left(st, 1) = "Æ" Then    '＋ー
                     g3.DrawString("+", fonttype1, Brushes.Black, (xx + xp + 3), yy - 2)   '書き込み
                     g3.DrawString("-", fonttype1, Brushes.Black, (xx + xp + 3), yy + 8)   '書き込み
@@ -831,7 +837,7 @@ Public Class Form65
                     gpp4.FillRectangle(Brushes.White, 0, 0, 50, 100)
                     gpp4.DrawString("√", fonttype1, Brushes.Black, -7, 0)   '書き込み
                     g3.DrawImage(app4, xx + xp + 5, yy - 12, 50, 180)   '書き込み
-                    g3.FillRectangle(Brushes.White, xx + xp + 17, yy - 12, xx + xp + 25, yy)
+                    g3.FillRectangle(Brushes.White, xx + xp + 17, yy - 12, 8, 12)
                     xp = xp + 13
                     cnt1 = cnt1 + 1
                     hbar = True      '.根号が始まる印
@@ -895,7 +901,7 @@ Public Class Form65
                                         End If
                                     End If
                                 Next ie
-                                If hz.IndexOf("√") > 0 Then
+                                If hz.IndexOf("√") >= 0 Then
                                     g3.DrawLine(pen1b, Hx1 + lx1, yy - 11, Hx1 + lx1 + (15 * Hx2) - 7, yy - 11) '上棒
                                 End If
                                 For ie = 0 To hy.Length - 1       'データーの数分繰り返す
@@ -1034,6 +1040,8 @@ Public Class Form65
             End If
             st = st.Remove(0, 1)
         Next i
+        gpp4.Dispose()
+        app4.Dispose()
     End Sub
 
     ''' <summary>
