@@ -205,8 +205,8 @@ Public Class Form71
             ' Box 1 needs no redraw loop, since no slot has been filled yet in this click. Numbers
             ' 101 to 112 call form31.mon1 to mon12, and 201 to 212 call Form61.mon1 to mon12; the
             ' last two digits pick the routine. Example: 107 calls form31.mon7 and 210 calls
-            ' Form61.mon10. The match is on the exact text of the box, not on its parsed value.
-            Select Case TextBox1.Text
+            ' Form61.mon10. The match is on the parsed value of the box, so leading zeros are ignored.
+            Select Case Integer.Parse(TextBox1.Text).ToString
                 Case "101"
                     ' The routine must run before the copy, because the copy reads the monst,
                     ' stkota, miti and mkota arrays that it leaves filled.
@@ -445,7 +445,7 @@ Public Class Form71
             ' text but different stkota or miti values count as a repeat. The loop ends only when
             ' a call to the chosen mon routine leaves a monst(1) that is not yet kept.
             Do
-                Select Case TextBox2.Text
+                Select Case Integer.Parse(TextBox2.Text).ToString
                     Case "101"
                         form31.mon1()
                         For i As Integer = 1 To 20
@@ -671,7 +671,7 @@ Public Class Form71
                 ' the next box is read. A box from the other set is compared by text in the same
                 ' way.
                 Do
-                    Select Case TextBox3.Text
+                    Select Case Integer.Parse(TextBox3.Text).ToString
                         Case "101"
                             form31.mon1()
                             For i As Integer = 1 To 20
@@ -897,7 +897,7 @@ Public Class Form71
                     ' boxes 1 to 4, the fourth draw must differ from the three texts already drawn
                     ' for 101.
                     Do
-                        Select Case TextBox4.Text
+                        Select Case Integer.Parse(TextBox4.Text).ToString
                             Case "101"
                                 form31.mon1()
                                 For i As Integer = 1 To 20
@@ -1122,7 +1122,7 @@ Public Class Form71
                         ' Redraw until the text differs from slots 1, 11, 21 and 31. Each added
                         ' box adds one more text that a draw must avoid.
                         Do
-                            Select Case TextBox5.Text
+                            Select Case Integer.Parse(TextBox5.Text).ToString
                                 Case "101"
                                     form31.mon1()
                                     For i As Integer = 1 To 20
@@ -1347,7 +1347,7 @@ Public Class Form71
                             ' Redraw until the text differs from all five slots already kept: 1,
                             ' 11, 21, 31 and 41.
                             Do
-                                Select Case TextBox6.Text
+                                Select Case Integer.Parse(TextBox6.Text).ToString
                                     Case "101"
                                         form31.mon1()
                                         For i As Integer = 1 To 20
