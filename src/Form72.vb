@@ -146,6 +146,8 @@ Public Class Form72
         kg.FillRectangle(Brushes.White, 0, 0, 30, 60)
         kg.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(kimg, (xx - 10), (yy - 13), 30, bai)
+        kg.Dispose()
+        kimg.Dispose()
     End Sub
 
     ''' <summary>
@@ -157,6 +159,8 @@ Public Class Form72
         kg.FillRectangle(Brushes.White, 0, 0, 30, 60)
         kg.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(kimg, (xx - 10), (yy - 13), 30, bai)
+        kg.Dispose()
+        kimg.Dispose()
     End Sub
 
     ''' <summary>
@@ -301,7 +305,7 @@ Public Class Form72
                 g.DrawString(sr, fonttype1, Brushes.Black, (xx + x + 3), yy)
                 x = x + sr.Length * 16
                 c = c + sr.Length
-                g.DrawArc(pen1b, x - sr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + x - sr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, (xx + x + 3), (yy - 2))
@@ -328,7 +332,7 @@ Public Class Form72
                 sg.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 sg.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(simg, (xx + x + 5), (yy - 12), 50, 180)
-                g.FillRectangle(Brushes.White, xx + x + 17, yy - 12, xx + x + 25, yy)
+                g.FillRectangle(Brushes.White, xx + x + 17, yy - 12, 8, 12)
                 x = x + 13
                 c = c + 1
                 flag = True
@@ -568,6 +572,8 @@ Public Class Form72
             End If
             st = st.Remove(0, 1)
         Next
+        sg.Dispose()
+        simg.Dispose()
     End Sub
 
     ''' <summary>
@@ -697,7 +703,7 @@ Public Class Form72
                 g3.DrawString(sr, fonttype1, Brushes.Black, (xx + x + 3), yy)
                 x = x + sr.Length * 16
                 c = c + sr.Length
-                g3.DrawArc(pen1b, x - sr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + x - sr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, (xx + x + 3), (yy - 2))
@@ -721,7 +727,7 @@ Public Class Form72
                 sg.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 sg.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(simg, (xx + x + 5), (yy - 12), 50, 180)
-                g3.FillRectangle(Brushes.White, xx + x + 17, yy - 12, xx + x + 25, yy)
+                g3.FillRectangle(Brushes.White, xx + x + 17, yy - 12, 8, 12)
                 x = x + 13
                 c = c + 1
                 flag = True
@@ -925,6 +931,8 @@ Public Class Form72
             End If
             st = st.Remove(0, 1)
         Next
+        sg.Dispose()
+        simg.Dispose()
     End Sub
 #End Region
 
