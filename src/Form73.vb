@@ -319,7 +319,7 @@ As String
                 g.DrawString(ddstr, fonttype1, Brushes.Black, xx + kk + 3, yy)
                 kk = kk + ddstr.Length * 16
                 kazu = kazu + ddstr.Length
-                g.DrawArc(pen1b, kk - ddstr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + kk - ddstr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, xx + kk + 3, yy - 2)
                 g.DrawString("-", fonttype1, Brushes.Black, xx + kk + 3, yy + 8)
@@ -341,7 +341,7 @@ As String
                 g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g4.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(bmp4, xx + kk + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + kk + 17, yy - 12, xx + kk + 25, yy)
+                g.FillRectangle(Brushes.White, xx + kk + 17, yy - 12, 8, 12)
 
                 kk = kk + 13
                 kazu = kazu + 1
@@ -707,7 +707,7 @@ As String
                 g3.DrawString(ddstr, fonttype1, Brushes.Black, xx + kk + 3, yy)
                 kk = kk + ddstr.Length * 16
                 kazu = kazu + ddstr.Length
-                g3.DrawArc(pen1b, kk - ddstr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + kk - ddstr.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + kk + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + kk + 3, yy + 8)
@@ -729,7 +729,7 @@ As String
                 g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g4.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(bmp4, xx + kk + 5, yy - 12, 50, 180)
-                g3.FillRectangle(Brushes.White, xx + kk + 17, yy - 12, xx + kk + 25, yy)
+                g3.FillRectangle(Brushes.White, xx + kk + 17, yy - 12, 8, 12)
 
                 kk = kk + 13
                 kazu = kazu + 1
