@@ -94,27 +94,29 @@ Public Class Form81
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim num As Integer
+        Dim v As Integer
         ' An empty box 1 does nothing, with no message.
         If TextBox1.Text <> "" Then
             ' Only x01 to x10 are accepted, so that the number plus 2 stays within x12, the last
             ' number of the same set. Example: 110 gives 111 and 112, while 111 is refused.
-            If Integer.Parse(TextBox1.Text) >= 101 And Integer.Parse(TextBox1.Text) <= 110 Then
+            Integer.TryParse(TextBox1.Text, v)
+            If v >= 101 And v <= 110 Then
                 ' Example: 205 puts 206 in box 2 and 207 in box 3.
                 num = Integer.Parse(TextBox1.Text) + 1
                 TextBox2.Text = num.ToString
                 num = Integer.Parse(TextBox1.Text) + 2
                 TextBox3.Text = num.ToString
-            ElseIf Integer.Parse(TextBox1.Text) >= 201 And Integer.Parse(TextBox1.Text) <= 210 Then
+            ElseIf v >= 201 And v <= 210 Then
                 num = Integer.Parse(TextBox1.Text) + 1
                 TextBox2.Text = num.ToString
                 num = Integer.Parse(TextBox1.Text) + 2
                 TextBox3.Text = num.ToString
-            ElseIf Integer.Parse(TextBox1.Text) >= 301 And Integer.Parse(TextBox1.Text) <= 310 Then
+            ElseIf v >= 301 And v <= 310 Then
                 num = Integer.Parse(TextBox1.Text) + 1
                 TextBox2.Text = num.ToString
                 num = Integer.Parse(TextBox1.Text) + 2
                 TextBox3.Text = num.ToString
-            ElseIf Integer.Parse(TextBox1.Text) >= 401 And Integer.Parse(TextBox1.Text) <= 410 Then
+            ElseIf v >= 401 And v <= 410 Then
                 num = Integer.Parse(TextBox1.Text) + 1
                 TextBox2.Text = num.ToString
                 num = Integer.Parse(TextBox1.Text) + 2
@@ -135,18 +137,19 @@ Public Class Form81
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim num As Integer
+        Dim v As Integer
         ' An empty box 1 shows a message and nothing is loaded.
         If TextBox1.Text = "" Then
             MessageBox.Show("数値が入力されていません。" & vbCr & "101～10,201～10,301～10,401～10の数字を入力して下さい。")
         Else
             ' The empty branches are the accepted ranges: x01 to x12 in each of the four sets, and
-            ' anything else falls to Else. Digits-only text always parses, except values above
-            ' 2147483647, which make Integer.Parse throw OverflowException, since nothing here
-            ' limits the length.
-            If Integer.Parse(TextBox1.Text) >= 101 And Integer.Parse(TextBox1.Text) <= 112 Then
-            ElseIf Integer.Parse(TextBox1.Text) >= 201 And Integer.Parse(TextBox1.Text) <= 212 Then
-            ElseIf Integer.Parse(TextBox1.Text) >= 301 And Integer.Parse(TextBox1.Text) <= 312 Then
-            ElseIf Integer.Parse(TextBox1.Text) >= 401 And Integer.Parse(TextBox1.Text) <= 412 Then
+            ' anything else falls to Else. Text that is not a valid integer, such as non-digits or
+            ' values above 2147483647, leaves v at 0 and so also falls to Else.
+            Integer.TryParse(TextBox1.Text, v)
+            If v >= 101 And v <= 112 Then
+            ElseIf v >= 201 And v <= 212 Then
+            ElseIf v >= 301 And v <= 312 Then
+            ElseIf v >= 401 And v <= 412 Then
             Else
                 MessageBox.Show("101～10,201～10,301～10,401～10の数字を入力して下さい。" & vbCr & "使用できるkeyは0～9とBSです。")
                 TextBox1.Text = ""
@@ -155,10 +158,8 @@ Public Class Form81
                 Exit Sub
             End If
             pg.FillRectangle(Brushes.White, 0, 0, 600, 600)
-            ' The match is on the text, not the parsed number. "0101" passes the range check as
-            ' 101 but hits no Case, so monst, mkota, stkota, miti and pic keep whatever the
-            ' previous load left in them.
-            Select Case TextBox1.Text
+            ' The match is on the parsed number, so "0101" selects the same Case as 101.
+            Select Case v.ToString()
                 ' ZQ1 numbers 101–112 call Form11's mon1 to mon12, and the last two digits give
                 ' the method number. Example: 107 calls mon7.
                 Case "101"
@@ -624,10 +625,11 @@ Public Class Form81
             If TextBox2.Text = "" Then
                 MessageBox.Show("数値が入力されていません。" & vbCr & "101～10,201～10,301～10,401～10の数字を入力して下さい。")
             Else
-                If Integer.Parse(TextBox2.Text) >= 101 And Integer.Parse(TextBox2.Text) <= 112 Then
-                ElseIf Integer.Parse(TextBox2.Text) >= 201 And Integer.Parse(TextBox2.Text) <= 212 Then
-                ElseIf Integer.Parse(TextBox2.Text) >= 301 And Integer.Parse(TextBox2.Text) <= 312 Then
-                ElseIf Integer.Parse(TextBox2.Text) >= 401 And Integer.Parse(TextBox2.Text) <= 412 Then
+                Integer.TryParse(TextBox2.Text, v)
+                If v >= 101 And v <= 112 Then
+                ElseIf v >= 201 And v <= 212 Then
+                ElseIf v >= 301 And v <= 312 Then
+                ElseIf v >= 401 And v <= 412 Then
                 Else
                     MessageBox.Show("101～10,201～10,301～10,401～10の数字を入力して下さい。" & vbCr & "使用できるkeyは0～9とBSです。")
                     TextBox2.Text = ""
@@ -639,7 +641,7 @@ Public Class Form81
                 End If
                 ' Uses the same number-to-screen mapping as question 1: 1xx goes to Form11, 2xx to
                 ' Form21, 3xx to form41, 4xx to Form51.
-                Select Case TextBox2.Text
+                Select Case v.ToString()
                     Case "101"
                         Form11.mon1()
                         For num = 1 To 20
@@ -1092,10 +1094,11 @@ Public Class Form81
                 If TextBox3.Text = "" Then
                     MessageBox.Show("数値が入力されていません。" & vbCr & "101～10,201～10,301～10,401～10の数字を入力して下さい。")
                 Else
-                    If Integer.Parse(TextBox3.Text) >= 101 And Integer.Parse(TextBox3.Text) <= 112 Then
-                    ElseIf Integer.Parse(TextBox3.Text) >= 201 And Integer.Parse(TextBox3.Text) <= 212 Then
-                    ElseIf Integer.Parse(TextBox3.Text) >= 301 And Integer.Parse(TextBox3.Text) <= 312 Then
-                    ElseIf Integer.Parse(TextBox3.Text) >= 401 And Integer.Parse(TextBox3.Text) <= 412 Then
+                    Integer.TryParse(TextBox3.Text, v)
+                    If v >= 101 And v <= 112 Then
+                    ElseIf v >= 201 And v <= 212 Then
+                    ElseIf v >= 301 And v <= 312 Then
+                    ElseIf v >= 401 And v <= 412 Then
                     Else
                         MessageBox.Show("101～10,201～10,301～10,401～10の数字を入力して下さい。" & vbCr & "使用できるkeyは0～9とBSです。")
                         TextBox3.Text = ""
@@ -1106,7 +1109,7 @@ Public Class Form81
                         Exit Sub
                     End If
                     ' Uses the same mapping as for questions 1 and 2.
-                    Select Case TextBox3.Text
+                    Select Case v.ToString()
                         Case "101"
                             Form11.mon1()
                             For num = 1 To 20
@@ -1627,8 +1630,8 @@ Public Class Form81
                 ' ignored. With fewer than three fields, an IndexOutOfRangeException is thrown
                 ' after the earlier boxes have already been set.
                 dat = buf.Split(","c)
-                ' Loaded values bypass the KeyPress filter. They must be digits only, because
-                ' printing parses them with Integer.Parse.
+                ' Loaded values bypass the KeyPress filter. Values that are not valid numbers are
+                ' refused with the range message when printing.
                 TextBox1.Text = dat(0)
                 TextBox2.Text = dat(1)
                 TextBox3.Text = dat(2)
