@@ -134,6 +134,8 @@ Public Class Form82
         '文字の描画
         g.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img, xx - 10, yy - 13, 30, bai)
+        g.Dispose()
+        img.Dispose()
     End Sub
 
     Sub gkakko(xx As Integer, yy As Integer, bai As Integer)
@@ -146,6 +148,8 @@ Public Class Form82
         gg.DrawString("{", fntc, Brushes.Black, 0, 0)
         ' Same as kakko but draws onto img instead of img3.
         g.DrawImage(img, xx - 10, yy - 13, 30, bai)
+        gg.Dispose()
+        img.Dispose()
     End Sub
 
     '通常文章
@@ -312,7 +316,7 @@ Public Class Form82
                 y = y + sukip_s.Length
                 ' Draws the top half of a 24x10 ellipse, from 185° through 170°, as an arc over
                 ' the "¢" payload.
-                g.DrawArc(pen1b, x - sukip_s.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + x - sukip_s.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, xx + x + 3, yy - 2)
                 g.DrawString("-", fonttype1, Brushes.Black, xx + x + 3, yy + 8)
@@ -546,6 +550,8 @@ Public Class Form82
             End If
             st = st.Remove(0, 1)
         Next
+        g3.Dispose()
+        img3.Dispose()
     End Sub
 
     '通常文章
@@ -578,7 +584,7 @@ Public Class Form82
         y = 0
 
         For i As Integer = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + x, yy - 6 + 2)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     x = x + 22
@@ -684,7 +690,7 @@ Public Class Form82
                 g3.DrawString(sukip_s, fonttype1, Brushes.Black, xx + x + 3, yy)
                 x = x + sukip_s.Length * 16
                 y = y + sukip_s.Length
-                g3.DrawArc(pen1b, x - sukip_s.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + x - sukip_s.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + x + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + x + 3, yy + 8)
@@ -732,7 +738,7 @@ Public Class Form82
                     plusminusnaide_x = 0
                     For k As Integer = 0 To rouhen.Length - 1
                         If rouhen.Substring(k, 1) = "√" Then
-                            g3.DrawString("√", fonttype1, Brushes.Black, naide_x, yy - 12)
+                            g3.DrawString("√", fonttype1, Brushes.Black, naide_x + suhen0, yy - 12)
                             arcnaide_x = naide_x + 15 + 5
                             naide_x = naide_x + 15 + 2
                             rootkazu = 6
@@ -855,6 +861,8 @@ Public Class Form82
             End If
             st = st.Remove(0, 1)
         Next
+        gk.Dispose()
+        imgk.Dispose()
     End Sub
 
     Private Sub PictureBox1_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseClick
