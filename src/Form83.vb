@@ -402,7 +402,7 @@ Public Class Form83
                             End If
 
                         Next
-                        If d1.IndexOf("√") > 0 Then
+                        If d1.IndexOf("√") >= 0 Then
                             g.DrawLine(pen1b, s1 + d3, yy - 11, s1 + d3 + 15 * s3 - 7, yy - 11)
                         End If
 
@@ -567,6 +567,8 @@ Public Class Form83
             End If
             st = st.Remove(0, 1)
         Next
+        mapg.Dispose()
+        map.Dispose()
     End Sub
 
     ''' <summary>
@@ -589,6 +591,8 @@ Public Class Form83
         Dim bko3 As Integer
         Dim id2 As Integer
         Dim d2i As Integer
+        Dim s1 As Integer
+        Dim s3 As Integer
         Dim s4 As String
         Dim s5 As String
 
@@ -599,7 +603,7 @@ Public Class Form83
         idoy = 0
         ids = 0
         For bt = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, bt) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + idoy, yy - 6 + 2)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     idoy = idoy + 22
@@ -744,11 +748,13 @@ Public Class Form83
                         bko3 = 0
                         For ss = 0 To d1.Length - 1
                             If d1.Substring(ss, 1) = "√" Then
-                                g3.DrawString("√", fonttype1, Brushes.Black, idox, yy - 12)
+                                g3.DrawString("√", fonttype1, Brushes.Black, idox + d3, yy - 12)
                                 BKO = idox + 15 + 5
                                 idox = idox + 15 + 2
                                 jj = 6
                                 id2 = 2
+                                s1 = idox
+                                s3 = d1.Length - d1.IndexOf("√")
                             ElseIf d1.Substring(ss, 1) = "Æ" Then
                                 g3.DrawString("+", fonttype1, Brushes.Black, idox + d3, yy - 14)
                                 g3.DrawString("-", fonttype1, Brushes.Black, idox + d3, yy - 4)
@@ -770,6 +776,9 @@ Public Class Form83
                             End If
 
                         Next
+                        If d1.IndexOf("√") >= 0 Then
+                            g3.DrawLine(pen1b, s1 + d3, yy - 11, s1 + d3 + 15 * s3 - 7, yy - 11)
+                        End If
 
                         For ss = 0 To d2.Length - 1
                             If d2.Substring(ss, 1) >= "a" And d2.Substring(ss, 1) <= "z" Then
@@ -875,6 +884,8 @@ Public Class Form83
             End If
             st = st.Remove(0, 1)
         Next
+        mapg.Dispose()
+        map.Dispose()
     End Sub
     ''' <summary>
     ''' Copies the scaled canvas shown in PictureBox1, not img. True keeps the data on the clipboard
