@@ -165,6 +165,7 @@ Public Class Form91
         Else
             ' The empty Then and ElseIf branches are the accepted ranges, 101 to 112 and 201 to
             ' 212. Only the Else branch acts.
+            TextBox1.Text = NormalizeNum(TextBox1.Text)
             If Integer.Parse(TextBox1.Text) >= 101 And Integer.Parse(TextBox1.Text) <= 112 Then
             ElseIf Integer.Parse(TextBox1.Text) >= 201 And Integer.Parse(TextBox1.Text) <= 212 Then
             Else
@@ -391,6 +392,7 @@ Public Class Form91
                 MessageBox.Show("数値が入力されていません。" & vbCr & "101～112 or 201～212の数字を入力して下さい。")
             Else
 
+                TextBox2.Text = NormalizeNum(TextBox2.Text)
                 If Integer.Parse(TextBox2.Text) >= 101 And Integer.Parse(TextBox2.Text) <= 112 Then
                 ElseIf Integer.Parse(TextBox2.Text) >= 201 And Integer.Parse(TextBox2.Text) <= 212 Then
                 Else
@@ -617,6 +619,7 @@ Public Class Form91
                     MessageBox.Show("数値が入力されていません。" & vbCr & "101～112 or 201～212の数字を入力して下さい。")
                 Else
 
+                    TextBox3.Text = NormalizeNum(TextBox3.Text)
                     If Integer.Parse(TextBox3.Text) >= 101 And Integer.Parse(TextBox3.Text) <= 112 Then
                     ElseIf Integer.Parse(TextBox3.Text) >= 201 And Integer.Parse(TextBox3.Text) <= 212 Then
                     Else
@@ -841,6 +844,7 @@ Public Class Form91
                         MessageBox.Show("数値が入力されていません。" & vbCr & "101～112 or 201～212の数字を入力して下さい。")
                     Else
 
+                        TextBox4.Text = NormalizeNum(TextBox4.Text)
                         If Integer.Parse(TextBox4.Text) >= 101 And Integer.Parse(TextBox4.Text) <= 112 Then
                         ElseIf Integer.Parse(TextBox4.Text) >= 201 And Integer.Parse(TextBox4.Text) <= 212 Then
                         Else
@@ -1069,6 +1073,7 @@ Public Class Form91
 
                             ' 問5 takes a wider range than 問1 to 問4. It accepts 101 to 112, 201 to
                             ' 212, 301 to 312 and 401 to 412.
+                            TextBox5.Text = NormalizeNum(TextBox5.Text)
                             If Integer.Parse(TextBox5.Text) >= 101 And Integer.Parse(TextBox5.Text) <= 112 Then
                             ElseIf Integer.Parse(TextBox5.Text) >= 201 And Integer.Parse(TextBox5.Text) <= 212 Then
                             ElseIf Integer.Parse(TextBox5.Text) >= 301 And Integer.Parse(TextBox5.Text) <= 312 Then
@@ -1694,4 +1699,12 @@ Public Class Form91
             Me.ComboBox38.Items.Add(System.IO.Path.GetFileName(path2))
         Next
     End Sub
+    ''' <summary>
+    ''' Returns the box text as a plain number, or "0" when it does not form an Integer.
+    ''' </summary>
+    Private Function NormalizeNum(s As String) As String
+        Dim n As Integer
+        If Integer.TryParse(s, n) Then Return n.ToString()
+        Return "0"
+    End Function
 End Class
