@@ -366,7 +366,7 @@ Public Class Form92
                 g0.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g0.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(img0, xx + x + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + x + 17, yy - 12, xx + x + 25, yy)
+                g.FillRectangle(Brushes.White, xx + x + 17, yy - 12, 8, 12)
                 x = x + 13
                 moz = moz + 1
                 np2 = True
@@ -442,9 +442,9 @@ Public Class Form92
                                     End If
                                 End If
                             Next
-                            ' When the √ sits after index 0, the overline starts after the
+                            ' When the numerator holds a √, the overline starts after the
                             ' radical. It spans 15 px per character from the √ to the end, less 7.
-                            If r.IndexOf("√") > 0 Then g.DrawLine(pen1b, center + a0, yy - 11, center + a0 + 15 * center2 - 7, yy - 11)
+                            If r.IndexOf("√") >= 0 Then g.DrawLine(pen1b, center + a0, yy - 11, center + a0 + 15 * center2 - 7, yy - 11)
 
 
                             For jj As Integer = 0 To s.Length - 1
@@ -619,6 +619,8 @@ Public Class Form92
             st = st.Remove(0, 1)
 
         Next j
+        g0.Dispose()
+        img0.Dispose()
     End Sub
     ''' <summary>
     ''' Same layout and markup rules as gyou2, but it draws through g3 into the 300x600 img3. A
@@ -780,7 +782,7 @@ Public Class Form92
                 g0.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g0.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(img0, xx + x + 5, yy - 12, 50, 180)
-                g3.FillRectangle(Brushes.White, xx + x + 17, yy - 12, xx + x + 25, yy)
+                g3.FillRectangle(Brushes.White, xx + x + 17, yy - 12, 8, 12)
                 x = x + 13
                 moz = moz + 1
                 np2 = True
