@@ -290,7 +290,7 @@ Public Class Form93
                 x += a.Length
                 ' This is a 24 by 10 box swept 170 degrees from 185, which draws an arch above the
                 ' text line.
-                g.DrawArc(pen1b, h - a.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + h - a.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then        ''プラスマイナス
                 ' The plus and minus are stacked 10 pixels apart to form one sign.
                 g.DrawString("+", fonttype1, Brushes.Black, xx + h + 3, yy - 2)
@@ -314,7 +314,7 @@ Public Class Form93
                 gw.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gw.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(img, xx + h + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + h + 17, yy - 12, xx + h + 25, yy)
+                g.FillRectangle(Brushes.White, xx + h + 17, yy - 12, 8, 12)
                 h = h + 13
                 x += 1
                 ' The overbar for this root is drawn only after the next character handled by the
@@ -388,7 +388,7 @@ Public Class Form93
                                 End If
                             End If
                         Next
-                        If a.IndexOf("√") > 0 Then              ''分数　上の　直線
+                        If a.IndexOf("√") >= 0 Then              ''分数　上の　直線
                             g.DrawLine(pen1b, a1 + p, yy - 11, a1 + p + 15 * a2 - 7, yy - 11)
                         End If
                         For n = 0 To b.Length - 1        ''分数　下
@@ -549,6 +549,8 @@ jump:
             End If
             st = st.Remove(0, 1)
         Next
+        gw.Dispose()
+        img.Dispose()
     End Sub
     ''' <summary>
     ''' This repeats the layout rules of gyou2 but draws on g3 and img3, the 300 by 600 bitmap. Any
@@ -677,7 +679,7 @@ jump:
                 g3.DrawString(a, fonttype1, Brushes.Black, xx + h + 3, yy)
                 h = h + a.Length * 16
                 x += a.Length
-                g3.DrawArc(pen1b, h - a.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + h - a.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then        ''プラスマイナス
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + h + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + h + 3, yy + 8)
@@ -699,7 +701,7 @@ jump:
                 gw.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gw.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g3.DrawImage(img, xx + h + 5, yy - 12, 50, 180)
-                g3.FillRectangle(Brushes.White, xx + h + 17, yy - 12, xx + h + 25, yy)
+                g3.FillRectangle(Brushes.White, xx + h + 17, yy - 12, 8, 12)
                 h = h + 13
                 x += 1
                 rutosqrt = True
@@ -762,7 +764,7 @@ jump:
                                 End If
                             End If
                         Next
-                        If a.IndexOf("√") > 0 Then              ''分数　上の　直線
+                        If a.IndexOf("√") >= 0 Then              ''分数　上の　直線
                             g3.DrawLine(pen1b, a1 + p, yy - 11, a1 + p + 15 * a2 - 7, yy - 11)
                         End If
                         For n = 0 To b.Length - 1        ''分数　下
