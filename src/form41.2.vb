@@ -137,7 +137,7 @@ Partial Public Class form41
                 g3.DrawString(stcc1, fnt, Brushes.Black, xx + ss + 3, yy)
                 ss = ss + (stcc1.Length * 16)
                 cc = cc + stcc1.Length
-                g3.DrawArc(pen1b, ss - (stcc1.Length * 8) - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + ss - (stcc1.Length * 8) - 8, yy - 2, 24, 10, 185, 170)
 
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fnt, Brushes.Black, xx + ss + 3, yy - 2)
@@ -329,6 +329,8 @@ Partial Public Class form41
             End If
             st = st.Remove(0, 1)
         Next
+        gmond3.Dispose()
+        imgmond3.Dispose()
     End Sub
     Public Sub syoki()
         ' Each mon routine shows its own hint button after this, so only that one stays visible.
