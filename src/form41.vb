@@ -67,6 +67,8 @@ Partial Public Class form41
         ' The -10/-13 offset puts the top-left of the glyph box above and left of (xx, yy). Only
         ' the height is scaled, from 60 to bai.
         g3.DrawImage(bit, xx - 10, yy - 13, 30, bai)
+        g4.Dispose()
+        bit.Dispose()
 
     End Sub
     ''' <summary>
@@ -80,6 +82,8 @@ Partial Public Class form41
         g4.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g4.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(bit, xx - 10, yy - 13, 30, bai)
+        g4.Dispose()
+        bit.Dispose()
 
     End Sub
 
@@ -244,7 +248,7 @@ Partial Public Class form41
                 g.DrawString(ho1, fnt, Brushes.Black, xx + c1 + 3, yy)
                 c1 = c1 + ho1.Length * 16
                 c2 = c2 + ho1.Length
-                g.DrawArc(pen1b, c1 - ho1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + c1 - ho1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
 
             ElseIf Strings.Left(st, 1) = "Æ" Then
@@ -337,7 +341,7 @@ Partial Public Class form41
                             End If
                         Next
 
-                        If ho1.IndexOf("√") > 0 Then
+                        If ho1.IndexOf("√") >= 0 Then
                             g.DrawLine(pen1b, hitaB1 + naisuA, yy - 11, hitaB1 + naisuA + 15 * penn - 7, yy - 11)
                         End If
 
@@ -486,6 +490,8 @@ Partial Public Class form41
             End If
             st = st.Remove(0, 1)
         Next
+        g4.Dispose()
+        bit.Dispose()
 
     End Sub
 
