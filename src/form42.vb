@@ -295,7 +295,7 @@ Public Class form42
                 g.DrawString(epn, fonttype1, Brushes.Black, xx + su2 + 3, yy)
                 su2 += epn.Length * 16
                 ww += epn.Length
-                g.DrawArc(pen1b, su2 - epn.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + su2 - epn.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, xx + su2 + 3, yy - 2)
                 g.DrawString("-", fonttype1, Brushes.Black, xx + su2 + 3, yy + 8)
@@ -373,7 +373,7 @@ Public Class form42
                             If epn1.Substring(ix, 1) = "+" Or epn1.Substring(ix, 1) = "-" Then ta2 = tw + 5 - 14
                         End If
                     Next
-                    If epn1.IndexOf("√") > 0 Then
+                    If epn1.IndexOf("√") >= 0 Then
                         g.DrawLine(pen1b, rcr + oaw, yy - 11, rcr + oaw + 15 * rcw - 7, yy - 11)
                     End If
 
@@ -522,6 +522,8 @@ Public Class form42
             End If
             st = st.Remove(0, 1)
         Next
+        gs.Dispose()
+        imgs.Dispose()
     End Sub
     ''' <summary>
     ''' Lays text out like gyou2 but onto img3 through g3. Root contents here always use fntcc and
@@ -541,7 +543,7 @@ Public Class form42
         Dim epn As String
 
         For ii As Integer = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, ii) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + su2, yy - 6 + 2)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     su2 += 22
@@ -645,7 +647,7 @@ Public Class form42
                 g3.DrawString(epn, fonttype1, Brushes.Black, xx + su2 + 3, yy)
                 su2 += epn.Length * 16
                 ww += epn.Length
-                g3.DrawArc(pen1b, su2 - epn.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + su2 - epn.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + su2 + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + su2 + 3, yy + 8)
@@ -690,7 +692,7 @@ Public Class form42
                     Dim ta2 As Integer = 0
                     For ix As Integer = 0 To epn1.Length - 1
                         If epn1.Substring(ix, 1) = "√" Then
-                            g3.DrawString("√", fonttype1, Brushes.Black, tw, yy - 12)
+                            g3.DrawString("√", fonttype1, Brushes.Black, tw + oaw, yy - 12)
                             rc5 = tw + 15 + 5
                             tw += 15 + 2
                             tc = 6
