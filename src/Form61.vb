@@ -237,7 +237,7 @@ Public Class Form61
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(img2, xx + kazu + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + kazu + 17, yy - 12, xx + kazu + 25, yy)
+                g.FillRectangle(Brushes.White, xx + kazu + 17, yy - 12, 8, 12)
                 kazu = kazu + 13
                 kazu1 = kazu1 + 1
                 root = True

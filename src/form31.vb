@@ -242,7 +242,7 @@ Public Class form31
                 gc.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 gc.DrawString("√", fonttype1, Brushes.Black, -7, 0)
                 g.DrawImage(tempBmp, xx + yoko + 5, yy - 12, 50, 180)
-                g.FillRectangle(Brushes.White, xx + yoko + 17, yy - 12, xx + yoko + 25, yy)
+                g.FillRectangle(Brushes.White, xx + yoko + 17, yy - 12, 8, 12)
                 yoko = yoko + 13
                 hako = hako + 1
                 rutoflg = True
