@@ -641,7 +641,7 @@ jump1:
         Dim mx As Integer = 0
         Dim mc As Integer = 0
         For iiii As Integer = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, iiii) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + mx, yy - 6 + 2)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     mx = mx + 22
