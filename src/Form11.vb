@@ -229,7 +229,7 @@ Public Class Form11
                                                             g.DrawString(k7, fnt, Brushes.Black, xx + g1 + 3, yy)
                                                             g1 = g1 + k7.Length * 16
                                                             i = i + k7.Length
-                                                            g.DrawArc(pen1b, g1 - k7.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                                                            g.DrawArc(pen1b, xx + g1 - k7.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
                                                         Else : If Strings.Left(st, 1) = "Æ" Then
                                                                 g.DrawString("+", fnt, Brushes.Black, xx + g1 + 3, yy - 2)
                                                                 g.DrawString("-", fnt, Brushes.Black, xx + g1 + 3, yy + 8)
@@ -639,7 +639,7 @@ Public Class Form11
                                                     g3.DrawString(k7, fnt, Brushes.Black, xx + g1 + 3, yy)
                                                     g1 = g1 + k7.Length * 16
                                                     i = i + k7.Length
-                                                    g3.DrawArc(pen1b, g1 - k7.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                                                    g3.DrawArc(pen1b, xx + g1 - k7.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
                                                 Else
                                                     If Strings.Left(st, 1) = "Æ" Then
                                                         g3.DrawString("+", fnt, Brushes.Black, xx + g1 + 3, yy - 2)

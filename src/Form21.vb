@@ -277,7 +277,7 @@ Public Class Form21
                         g.DrawString(st1, fnt, Brushes.Black, xx + sx + 3, yy)
                         sx = sx + st1.Length * 16
                         xp = xp + st1.Length
-                        g.DrawArc(pen1b, sx - (st1.Length * 8) - 8, yy - 2, 24, 10, 185, 170)
+                        g.DrawArc(pen1b, xx + sx - (st1.Length * 8) - 8, yy - 2, 24, 10, 185, 170)
                     ElseIf Strings.Left(st, 1) = "Æ" Then
                         ' ± is built by stacking + over a - set 10 px lower, in one 17 px cell.
                         g.DrawString("+", fnt, Brushes.Black, xx + sx + 3, yy - 2)
@@ -651,7 +651,7 @@ Public Class Form21
                     g3.DrawString(st1, fnt, Brushes.Black, xx + sx + 3, yy)
                     sx = sx + st1.Length * 16
                     xp = xp + st1.Length
-                    g3.DrawArc(pen1b, sx - (st1.Length * 8) - 8, yy - 2, 24, 10, 185, 170)
+                    g3.DrawArc(pen1b, xx + sx - (st1.Length * 8) - 8, yy - 2, 24, 10, 185, 170)
                 ElseIf Strings.Left(st, 1) = "Æ" Then
                     g3.DrawString("+", fnt, Brushes.Black, xx + sx + 3, yy - 2)
                     g3.DrawString("-", fnt, Brushes.Black, xx + sx + 3, yy + 8)

@@ -614,7 +614,7 @@ Public Class Form22
                 g3.DrawString(kkd, fonttype1, Brushes.Black, xx + s + 3, yy)
                 s += kkd.Length * 16
                 cp += kkd.Length
-                g3.DrawArc(pen1b, s - kkd.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + s - kkd.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + s + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + s + 3, yy + 8)

@@ -571,7 +571,7 @@ Public Class Form23
                 g3.DrawString(ca, fonttype1, Brushes.Black, xx + ab + 3, yy)
                 ab = ab + ca.Length * 16
                 ac = ac + ca.Length
-                g3.DrawArc(pen1b, ab - ca.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + ab - ca.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fonttype1, Brushes.Black, xx + ab + 3, yy - 2)
                 g3.DrawString("-", fonttype1, Brushes.Black, xx + ab + 3, yy + 8)

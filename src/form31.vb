@@ -220,7 +220,7 @@ Public Class form31
                 g.DrawString(taku1, fonttype1, Brushes.Black, xx + yoko + 3, yy)
                 yoko = yoko + taku1.Length * 16
                 hako = hako + taku1.Length
-                g.DrawArc(pen1b, yoko - taku1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + yoko - taku1.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fonttype1, Brushes.Black, xx + yoko + 3, yy - 2)
                 g.DrawString("-", fonttype1, Brushes.Black, xx + yoko + 3, yy + 8)

@@ -355,7 +355,7 @@ Public Class form43
 
                 mx = mx + st4.Length * 16
                 mc += st4.Length
-                g.DrawArc(pen1b, mx - st4.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + mx - st4.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
                 GoTo jump1
             End If
 
@@ -763,7 +763,7 @@ jump1:
 
                                                 mx = mx + st4.Length * 16
                                                 mc += st4.Length
-                                                g3.DrawArc(pen1b, mx - st4.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                                                g3.DrawArc(pen1b, xx + mx - st4.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
                                             Else
                                                 If Strings.Left(st, 1) = "Æ" Then
                                                     g3.DrawString("+", fonttype1, Brushes.Black, xx + mx + 3, yy - 2)
