@@ -314,9 +314,8 @@ Public Class Form11
                                                                                                 End If
                                                                                             Next
                                                                                             ' The overline is 15 px per counted character, less
-                                                                                            ' 7. It is drawn only when the root is not the first
-                                                                                            ' character of the numerator.
-                                                                                            If k10.IndexOf("√") > 0 Then
+                                                                                            ' 7. It is drawn whenever the numerator holds a root.
+                                                                                            If k10.IndexOf("√") >= 0 Then
                                                                                                 g.DrawLine(pen1b, k2 + d, yy - 11, k2 + d + 15 * k3 - 7, yy - 11)
                                                                                             End If
                                                                                             For k13 = 0 To k11.Length - 1

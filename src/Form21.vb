@@ -372,7 +372,7 @@ Public Class Form21
                                             End If
                                         End If
                                     Next
-                                    If st1.IndexOf("√") > 0 Then
+                                    If st1.IndexOf("√") >= 0 Then
                                         g.DrawLine(pen1b, gx + gxLen, yy - 11, gx + gxLen + 15 * (gxLen2) - 7, yy - 11)
                                     End If
                                     For a = 0 To st2.Length - 1

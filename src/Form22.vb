@@ -371,8 +371,8 @@ Public Class Form22
                         Next
                         ' This overline runs from the root to the end of the numerator: 15 px per
                         ' character from √ onward, less 7. For "2√3", kk3 is 2 and the line is 23
-                        ' px. It is drawn only when the root follows at least one character.
-                        If kk.IndexOf("√") > 0 Then
+                        ' px. It is drawn whenever the numerator holds a root.
+                        If kk.IndexOf("√") >= 0 Then
                             g.DrawLine(pen1b, gy2 + h, yy - 11, gy2 + h + 15 * kk3 - 7, yy - 11)
                         End If
                         For j As Integer = 0 To kk2.Length - 1

@@ -529,9 +529,8 @@ Public Class form35
 
                             End If
                         Next
-                        ' In this branch the bar is drawn only when the root sign is not the
-                        ' numerator's first character.
-                        If gtr.IndexOf("√") > 0 Then
+                        ' In this branch the bar is drawn whenever the numerator holds a root.
+                        If gtr.IndexOf("√") >= 0 Then
                             g.DrawLine(pen1b, rootx + sf, yy - 11, rootx + sf + 15 * rootr - 7, yy - 11)
 
                         End If
@@ -985,7 +984,7 @@ Public Class form35
 
                             End If
                         Next
-                        If gtr.IndexOf("√") > 0 Then
+                        If gtr.IndexOf("√") >= 0 Then
                             g3.DrawLine(pen1b, rootx + sf, yy - 11, rootx + sf + 15 * rootr - 7, yy - 11)
 
                         End If

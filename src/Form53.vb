@@ -427,9 +427,8 @@ Public Class Form53
                                 End If
                             End If
                         Next
-                        ' IndexOf > 0 means the root is not the first numerator character; a root
-                        ' at position 0 gets no overline in this branch.
-                        If bunshi.IndexOf("√") > 0 Then
+                        ' IndexOf >= 0 means the numerator holds a root, in any position.
+                        If bunshi.IndexOf("√") >= 0 Then
 
                             g.DrawLine(pen1b, rootx + bunmojisu, yy - 11, rootx + bunmojisu + 15 * rootlen - 7, yy - 11)
                         End If

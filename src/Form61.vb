@@ -307,9 +307,9 @@ Public Class Form61
                                 End If
                             Next row4
                             ' In this branch the overbar runs 15 px per character from just after
-                            ' the √ to the end of the numerator. It is drawn only when √ is not
-                            ' the first numerator character.
-                            If nokori.IndexOf("√") > 0 Then
+                            ' the √ to the end of the numerator. It is drawn whenever the
+                            ' numerator holds a √.
+                            If nokori.IndexOf("√") >= 0 Then
                                 g.DrawLine(pen1b, txt1a + jj1, yy - 11, txt1a + jj1 + 15 * txt2a - 7, yy - 11)
                             End If
                             For row5 = 0 To (taihi.Length - 1)

@@ -413,8 +413,8 @@ Public Class Form63
                                     End If
                                 End If
                             Next
-                            ' Drawn only when √ is not the first numerator character.
-                            If rts.IndexOf("√") > 0 Then
+                            ' Drawn whenever the numerator holds a √.
+                            If rts.IndexOf("√") >= 0 Then
                                 g.DrawLine(pen1b, x8 + syo, yy - 11, x8 + syo + 15 * x9 - 7, yy - 11)
                             End If
 
@@ -804,7 +804,7 @@ Public Class Form63
                                     End If
                                 End If
                             Next
-                            If rts.IndexOf("√") > 0 Then
+                            If rts.IndexOf("√") >= 0 Then
                                 g3.DrawLine(pen1b, x8 + syo, yy - 11, x8 + syo + 15 * x9 - 7, yy - 11)
                             End If
 

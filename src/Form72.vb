@@ -410,9 +410,9 @@ Public Class Form72
                                 End If
                             Next
                             ' The bar length comes from the characters counted from the √ to the
-                            ' end of the numerator, 15 px each less 7. It is drawn only when √ is
-                            ' not the numerator's first character.
-                            If sr.IndexOf("√") > 0 Then
+                            ' end of the numerator, 15 px each less 7. It is drawn whenever the
+                            ' numerator holds a √.
+                            If sr.IndexOf("√") >= 0 Then
                                 g.DrawLine(pen1b, hinketu2 + c3, yy - 11, hinketu2 + c3 + 15 * ab - 7, yy - 11)
                             End If
                             For i As Integer = 0 To sr2.Length - 1
@@ -794,7 +794,7 @@ Public Class Form72
                                     End If
                                 End If
                             Next
-                            If sr.IndexOf("√") > 0 Then
+                            If sr.IndexOf("√") >= 0 Then
                                 g3.DrawLine(pen1b, hinketu2 + c3, yy - 11, hinketu2 + c3 + 15 * ab - 7, yy - 11)
                             End If
                             For i As Integer = 0 To sr2.Length - 1

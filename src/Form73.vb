@@ -409,9 +409,8 @@ As String
                             End If
                         Next
 
-                        ' The root overbar inside the numerator is drawn only when √ is not its
-                        ' first character. IndexOf of 0 or -1 draws nothing here.
-                        If string20.IndexOf("√") > 0 Then
+                        ' The root overbar inside the numerator is drawn whenever it holds a √.
+                        If string20.IndexOf("√") >= 0 Then
                             g.DrawLine(pen1b, miss1 + mitome, yy - 11, miss1 + mitome + 15 * mij - 7, yy - 11)
                         End If
 
@@ -792,7 +791,7 @@ As String
                             End If
                         Next
 
-                        If string20.IndexOf("√") > 0 Then
+                        If string20.IndexOf("√") >= 0 Then
                             g3.DrawLine(pen1b, miss1 + mitome, yy - 11, miss1 + mitome + 15 * mij - 7, yy - 11)
                         End If
 

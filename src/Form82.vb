@@ -401,9 +401,8 @@ Public Class Form82
                         End If
                     Next
                     ' The overbar covers rootKeta characters, counted from the root sign to the
-                    ' end of the upper row. It is drawn only when the sign is not the first
-                    ' character.
-                    If rouhen.IndexOf("√") > 0 Then
+                    ' end of the upper row. It is drawn whenever the upper row holds the sign.
+                    If rouhen.IndexOf("√") >= 0 Then
                         g.DrawLine(pen1b, rootStart_x + suhen0, yy - 11, rootStart_x + suhen0 + 15 * rootKeta - 7, yy - 11)
                     End If
 

@@ -848,7 +848,7 @@ Public Class Form92
                                     End If
                                 End If
                             Next
-                            If r.IndexOf("√") > 0 Then g3.DrawLine(pen1b, center + a0, yy - 11, center + a0 + 15 * center2 - 7, yy - 11)
+                            If r.IndexOf("√") >= 0 Then g3.DrawLine(pen1b, center + a0, yy - 11, center + a0 + 15 * center2 - 7, yy - 11)
 
 
                             For jj As Integer = 0 To s.Length - 1

@@ -317,7 +317,7 @@ Public Class form31
                                     End If
                                 End If
                             Next
-                            If taku1.IndexOf("√") > 0 Then
+                            If taku1.IndexOf("√") >= 0 Then
                                 g.DrawLine(pen1b, rutoxx2 + sapo1, yy - 11, rutoxx2 + sapo1 + 15 * rutoL - 7, yy - 11)
                             End If
                             For k = 0 To taku2.Length - 1

@@ -459,9 +459,8 @@ Public Class form43
                             End If
                         End If
                     Next
-                    ' IndexOf > 0 means a √ in the first position of the numerator gets no bar in
-                    ' this branch.
-                    If st1.IndexOf("√") > 0 Then
+                    ' IndexOf >= 0 means the numerator holds a √, in any position.
+                    If st1.IndexOf("√") >= 0 Then
                         g.DrawLine(pen1b, f1x + su1, yy - 11, f1x + su1 + 15 * (f1c) - 7, yy - 11)
                     End If
                     For i As Integer = 0 To st2.Length - 1
