@@ -501,6 +501,8 @@ Public Class Form13
         Dim g0, gf As Integer
         Dim g1, gg, g2, g4, g5, g6, g7, g8, ga, gh, gh1 As Integer
         Dim ka1, ka2, ka3 As String
+        Dim nx As Integer
+        Dim ny As Integer
         gf = 40
         yy = 12 + yy
         g0 = 0
@@ -632,6 +634,8 @@ Public Class Form13
                             g4 = g4 + 15 + 2
                             g7 = 6
                             g6 = 2
+                            nx = g4
+                            ny = ka1.Length - ka1.IndexOf("√")
                         ElseIf ka1.Substring(i, 1) = "Æ" Then
                             g3.DrawString("+", fonttype1, Brushes.Black, g4 + g2, yy - 14)
                             g3.DrawString("-", fonttype1, Brushes.Black, g4 + g2, yy - 4)
@@ -654,6 +658,9 @@ Public Class Form13
                         End If
 
                     Next
+                    If ka1.IndexOf("√") >= 0 Then
+                        g3.DrawLine(pen1b, nx + g2, yy - 11, nx + g2 + 15 * ny - 7, yy - 11)
+                    End If
                     For i = 0 To ka2.Length - 1
                         If ka2.Substring(i, 1) >= "a" And ka2.Substring(i, 1) <= "z" Then
                             g3.DrawString(ka2.Substring(i, 1), fonttype3, Brushes.Black, xx + g0 + 5 + 15 * i, 23 + yy - 12 - 5 + 2)

@@ -556,6 +556,7 @@ Public Class Form21
         Dim gx6 As Integer
         Dim gx As Integer
         Dim gxLen As Integer
+        Dim gxLen2 As Integer
         Dim img2 As New Bitmap(50, 100)
         Dim g2 As Graphics = Graphics.FromImage(img2)
 
@@ -702,11 +703,13 @@ Public Class Form21
                                 gx5 = 0
                                 For a = 0 To st1.Length - 1
                                     If st1.Substring(a, 1) = "√" Then
-                                        g3.DrawString("√", fnt, Brushes.Black, gx1, yy - 12)
+                                        g3.DrawString("√", fnt, Brushes.Black, gx1 + gxLen, yy - 12)
                                         gx3 = gx1 + 15 + 5
                                         gx1 = gx1 + 15 + 2
                                         gx2 = 6
                                         gx6 = 2
+                                        gx = gx1
+                                        gxLen2 = st1.Length - st1.IndexOf("√")
                                     ElseIf st1.Substring(a, 1) = "Æ" Then
                                         g3.DrawString("+", fnt, Brushes.Black, gx1 + gxLen, yy - 14)
                                         g3.DrawString("-", fnt, Brushes.Black, gx1 + gxLen, yy - 4)
@@ -727,6 +730,9 @@ Public Class Form21
                                         End If
                                     End If
                                 Next
+                                If st1.IndexOf("√") >= 0 Then
+                                    g3.DrawLine(pen1b, gx + gxLen, yy - 11, gx + gxLen + 15 * (gxLen2) - 7, yy - 11)
+                                End If
                                 For a = 0 To st2.Length - 1
                                     If st2.Substring(a, 1) >= "a" And st2.Substring(a, 1) <= "z" Then
                                         g3.DrawString(st2.Substring(a, 1), fntcc, Brushes.Black, xx + sx + 5 + (15 * a), 23 + yy - 12 - 5 + 2)

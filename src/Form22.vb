@@ -533,6 +533,7 @@ Public Class Form22
         Dim sg As Graphics = Graphics.FromImage(sy)
         Dim siz, s, idx, h, cp, gy, gg, flg, kks, kkp, cp2, kk2z As Integer
         Dim za, kkd, kk, kk2 As String
+        Dim gy2, kk3 As Integer
 
         siz = 40
         yy = 12 + yy
@@ -665,6 +666,8 @@ Public Class Form22
                                 gy += 15 + 2
                                 flg = 6
                                 cp2 = 2
+                                gy2 = gy
+                                kk3 = kk.Length - kk.IndexOf("√")
                             ElseIf kk.Substring(z, 1) = "Æ" Then
                                 g3.DrawString("+", fonttype1, Brushes.Black, gy + h, yy - 14)
                                 g3.DrawString("-", fonttype1, Brushes.Black, gy + h, yy - 4)
@@ -683,6 +686,9 @@ Public Class Form22
                                 If kk.Substring(z, 1) = "+" Or kk.Substring(z, 1) = "-" Then kkp = gy + 5 - 14
                             End If
                         Next
+                        If kk.IndexOf("√") >= 0 Then
+                            g3.DrawLine(pen1b, gy2 + h, yy - 11, gy2 + h + 15 * kk3 - 7, yy - 11)
+                        End If
                         For j As Integer = 0 To kk2.Length - 1
                             If kk2.Substring(j, 1) >= "a" And kk2.Substring(j, 1) <= "z" Then
                                 g3.DrawString(kk2.Substring(j, 1), fonttype3, Brushes.Black, xx + s + 5 + 15 * j, 23 + yy - 12 - 5 + 2)

@@ -484,6 +484,8 @@ Public Class Form23
         Dim as6 As Integer
         Dim as5 As Integer
         Dim as7 As Integer
+        Dim as8 As Integer
+        Dim as9 As Integer
         Dim at As String
         Dim at2 As String
         Dim ca As String
@@ -616,7 +618,7 @@ Public Class Form23
                     as6 = 0
                     as5 = 0
                     For po As Integer = 0 To at.Length - 1
-                        If at.Substring(po, 1) = "√" Then g3.DrawString("√", fonttype1, Brushes.Black, as2, yy - 12) : ap2 = as2 + 15 + 5 : as2 = as2 + 15 + 2 : ap = 6 : as6 = 2 : Continue For
+                        If at.Substring(po, 1) = "√" Then g3.DrawString("√", fonttype1, Brushes.Black, as2 + qp, yy - 12) : ap2 = as2 + 15 + 5 : as2 = as2 + 15 + 2 : ap = 6 : as6 = 2 : as8 = as2 : as9 = at.Length - at.IndexOf("√") : Continue For
                         If at.Substring(po, 1) = "Æ" Then g3.DrawString("+", fonttype1, Brushes.Black, as2 + qp, yy - 14) : g3.DrawString("-", fonttype1, Brushes.Black, as2 + qp, yy - 4) : as2 = as2 + 14 : Continue For
                         If at.Substring(po, 1) = "^" Then g3.DrawString("2", fonttype2, Brushes.Black, as2 + qp + 4, yy - 12) : as2 = as2 + 10 : Continue For
 
@@ -634,6 +636,7 @@ Public Class Form23
 
                         Continue For
                     Next
+                    If at.IndexOf("√") >= 0 Then g3.DrawLine(pen1b, as8 + qp, yy - 11, as8 + qp + 15 * as9 - 7, yy - 11)
 
                     For i As Integer = 0 To at2.Length - 1
                         If at2.Substring(i, 1) >= "a" And at2.Substring(i, 1) <= "z" Then

@@ -482,6 +482,8 @@ Public Class Form51
         Dim g2 As Integer
         Dim d As Integer
         Dim j As Integer
+        Dim k2 As Integer
+        Dim k3 As Integer
         Dim k4 As Integer
         Dim k5 As Integer
         Dim k6 As Integer
@@ -644,11 +646,13 @@ Public Class Form51
                                                                                     k12 = 0
                                                                                     For k13 = 0 To k10.Length - 1
                                                                                         If k10.Substring(k13, 1) = "√" Then
-                                                                                            g3.DrawString("√", fnt, Brushes.Black, j, yy - 12)
+                                                                                            g3.DrawString("√", fnt, Brushes.Black, j + d, yy - 12)
                                                                                             k5 = j + 15 + 5
                                                                                             j = j + 15 + 2
                                                                                             k4 = 6
                                                                                             k9 = 2
+                                                                                            k2 = j
+                                                                                            k3 = k10.Length - k10.IndexOf("√")
                                                                                         Else
                                                                                             If k10.Substring(k13, 1) = "Æ" Then
                                                                                                 g3.DrawString("+", fnt, Brushes.Black, j + d, yy - 14)
@@ -674,6 +678,9 @@ Public Class Form51
                                                                                             End If
                                                                                         End If
                                                                                     Next
+                                                                                    If k10.IndexOf("√") >= 0 Then
+                                                                                        g3.DrawLine(pen1b, k2 + d, yy - 11, k2 + d + 15 * k3 - 7, yy - 11)
+                                                                                    End If
                                                                                     For k13 = 0 To k11.Length - 1
                                                                                         If k11.Substring(k13, 1) >= "a" And k11.Substring(k13, 1) <= "z" Then
                                                                                             g3.DrawString(k11.Substring(k13, 1), fntcc, Brushes.Black, xx + g1 + 5 + 15 * k13, 23 + yy - 12 - 5 + 2)

@@ -656,6 +656,7 @@ Public Class Form52
     Public Sub gyou23(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
         Dim si, sum, sb, waru, lastsb, rplus, hlen, sta, sgyou, syazi, lineend, pmark, hnum As Integer
         Dim str, strue, roots, backs, fuku As String
+        Dim rsta, rlen As Integer
         ' kimg is the bracket scratch here because g3 is the output surface.
         Dim kimg As Bitmap = New Bitmap(50, 100)
         Dim kg As Graphics = Graphics.FromImage(kimg)
@@ -834,11 +835,13 @@ Public Class Form52
                                                                                     pmark = 0
                                                                                     For j As Integer = 0 To roots.Length - 1
                                                                                         If roots.Substring(j, 1) = "√" Then
-                                                                                            g3.DrawString("√", fonttype1, Brushes.Black, sta, yy - 12)
+                                                                                            g3.DrawString("√", fonttype1, Brushes.Black, sta + rplus, yy - 12)
                                                                                             syazi = sta + 15 + 5
                                                                                             sta = sta + 15 + 2
                                                                                             sgyou = 6
                                                                                             hnum = 2
+                                                                                            rsta = sta
+                                                                                            rlen = roots.Length - roots.IndexOf("√")
                                                                                         Else
                                                                                             If roots.Substring(j, 1) = "Æ" Then
                                                                                                 g3.DrawString("+", fonttype1, Brushes.Black, sta + rplus, yy - 14)
@@ -864,6 +867,9 @@ Public Class Form52
                                                                                             End If
                                                                                         End If
                                                                                     Next
+                                                                                    If roots.IndexOf("√") >= 0 Then
+                                                                                        g3.DrawLine(pen1b, rsta + rplus, yy - 11, rsta + rplus + 15 * rlen - 7, yy - 11)
+                                                                                    End If
 
                                                                                     For j As Integer = 0 To backs.Length - 1
                                                                                         If backs.Substring(j, 1) >= "a" And backs.Substring(j, 1) <= "z" Then

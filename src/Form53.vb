@@ -608,6 +608,8 @@ Public Class Form53
         Dim st3 As String
         Dim st4 As String
         Dim st5 As String
+        Dim rootx As Integer
+        Dim rootlen As Integer
         For i = 1 To st.Length
 
             If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
@@ -776,11 +778,13 @@ Public Class Form53
 
                         For x = 0 To bunshi.Length - 1
                             If bunshi.Substring(x, 1) = "√" Then
-                                g3.DrawString("√", fonttype1, Brushes.Black, le, yy - 12)
+                                g3.DrawString("√", fonttype1, Brushes.Black, le + bunmojisu, yy - 12)
                                 ibun = le + 15 + 5
                                 le = le + 15 + 2
                                 hx = 6
                                 ff = 2
+                                rootx = le
+                                rootlen = bunshi.Length - bunshi.IndexOf("√")
                             ElseIf bunshi.Substring(x, 1) = "Æ" Then
                                 g3.DrawString("+", fonttype1, Brushes.Black, le + bunmojisu, yy - 14)
                                 g3.DrawString("-", fonttype1, Brushes.Black, le + bunmojisu, yy - 4)
@@ -801,6 +805,9 @@ Public Class Form53
                                 End If
                             End If
                         Next
+                        If bunshi.IndexOf("√") >= 0 Then
+                            g3.DrawLine(pen1b, rootx + bunmojisu, yy - 11, rootx + bunmojisu + 15 * rootlen - 7, yy - 11)
+                        End If
 
                         For x = 0 To bunbo.Length - 1
                             If bunbo.Substring(x, 1) >= "a" And bunbo.Substring(x, 1) <= "z" Then

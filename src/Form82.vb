@@ -573,6 +573,8 @@ Public Class Form82
         Dim plusminuskazu As Integer
         Dim plusminusnaide_x As Integer
         Dim plusminusnaide_x2 As Integer
+        Dim rootStart_x As Integer
+        Dim rootKeta As Integer
         ' gk is the bracket scratch image here, because the field g3 is the drawing target.
         Dim imgk As New Bitmap(50, 100)
         Dim gk As Graphics = Graphics.FromImage(imgk)
@@ -742,6 +744,8 @@ Public Class Form82
                             naide_x = naide_x + 15 + 2
                             rootkazu = 6
                             plusminusnaide_x2 = 2
+                            rootStart_x = naide_x
+                            rootKeta = rouhen.Length - rouhen.IndexOf("√")
                         ElseIf rouhen.Substring(k, 1) = "Æ" Then
                             g3.DrawString("+", fonttype1, Brushes.Black, naide_x + suhen0, yy - 14)
                             g3.DrawString("-", fonttype1, Brushes.Black, naide_x + suhen0, yy - 4)
@@ -762,6 +766,9 @@ Public Class Form82
                             End If
                         End If
                     Next
+                    If rouhen.IndexOf("√") >= 0 Then
+                        g3.DrawLine(pen1b, rootStart_x + suhen0, yy - 11, rootStart_x + suhen0 + 15 * rootKeta - 7, yy - 11)
+                    End If
 
                     For k As Integer = 0 To suhen.Length - 1
                         If suhen.Substring(k, 1) >= "a" And suhen.Substring(k, 1) <= "z" Then

@@ -186,11 +186,13 @@ Partial Public Class form41
                     pp = 0
                     For d = 0 To sst6.Length - 1
                         If sst6.Substring(d, 1) = "√" Then
-                            g3.DrawString("√", fnt, Brushes.Black, rr, yy - 12)
+                            g3.DrawString("√", fnt, Brushes.Black, rr + jj, yy - 12)
                             commc = rr + 15 + 5
                             rr = rr + 15 + 2
                             aa = 6
                             sss = 2
+                            oo = rr
+                            ww = sst6.Length - sst6.IndexOf("√")
                         ElseIf sst6.Substring(d, 1) = "Æ" Then
                             g3.DrawString("+", fnt, Brushes.Black, rr + jj, (yy - 12) - 2)
                             g3.DrawString("-", fnt, Brushes.Black, rr + jj, (yy - 12) + 8)
@@ -211,6 +213,9 @@ Partial Public Class form41
                             End If
                         End If
                     Next
+                    If sst6.IndexOf("√") >= 0 Then
+                        g3.DrawLine(pen1b, oo + jj, yy - 11, oo + jj + 15 * ww - 7, yy - 11)
+                    End If
                     For d = 0 To ss3.Length - 1
                         If (ss3.Substring(d, 1) >= "a") And (ss3.Substring(d, 1) <= "z") Then
                             g3.DrawString(ss3.Substring(d, 1), fntcc, Brushes.Black, xx + ss + 5 + (15 * d), (23 + yy - 12 - 5) + 2)

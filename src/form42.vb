@@ -690,6 +690,8 @@ Public Class form42
                     Dim rp5 As Integer = 0
                     Dim ta As Integer = 0
                     Dim ta2 As Integer = 0
+                    Dim rcr As Integer
+                    Dim rcw As Integer
                     For ix As Integer = 0 To epn1.Length - 1
                         If epn1.Substring(ix, 1) = "√" Then
                             g3.DrawString("√", fonttype1, Brushes.Black, tw + oaw, yy - 12)
@@ -697,6 +699,8 @@ Public Class form42
                             tw += 15 + 2
                             tc = 6
                             ta = 2
+                            rcr = tw
+                            rcw = epn1.Length - epn1.IndexOf("√")
                         ElseIf epn1.Substring(ix, 1) = "Æ" Then
                             g3.DrawString("+", fonttype1, Brushes.Black, tw + oaw, yy - 14)
                             g3.DrawString("-", fonttype1, Brushes.Black, tw + oaw, yy - 4)
@@ -716,6 +720,9 @@ Public Class form42
                             If epn1.Substring(ix, 1) = "+" Or epn1.Substring(ix, 1) = "-" Then ta2 = tw + 5 - 14
                         End If
                     Next
+                    If epn1.IndexOf("√") >= 0 Then
+                        g3.DrawLine(pen1b, rcr + oaw, yy - 11, rcr + oaw + 15 * rcw - 7, yy - 11)
+                    End If
                     For ix As Integer = 0 To epn2.Length - 1
                         If epn2.Substring(ix, 1) >= "a" And epn2.Substring(ix, 1) <= "z" Then
                             g3.DrawString(epn2.Substring(ix, 1), fonttype3, Brushes.Black, xx + su2 + 5 + 15 * ix, 23 + yy - 12 - 5 + 2)

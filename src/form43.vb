@@ -639,6 +639,8 @@ jump1:
         yy = 12 + yy
         Dim mx As Integer = 0
         Dim mc As Integer = 0
+        Dim f1x As Integer
+        Dim f1c As Integer
         For iiii As Integer = 1 To st.Length
             If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fonttype3, Brushes.Black, xx + mx, yy - 6 + 2)
@@ -821,11 +823,13 @@ jump1:
                                                                                     ' the su1 centring shift, and no radical bar is
                                                                                     ' drawn.
                                                                                     If st1.Substring(i, 1) = "√" Then
-                                                                                        g3.DrawString("√", fonttype1, Brushes.Black, mx1, yy - 12)
+                                                                                        g3.DrawString("√", fonttype1, Brushes.Black, mx1 + su1, yy - 12)
                                                                                         mx5 = mx1 + 15 + 5
                                                                                         mx1 = mx1 + 15 + 2
                                                                                         fr = 6
                                                                                         mx10 = 2
+                                                                                        f1x = mx1
+                                                                                        f1c = st1.Length - st1.IndexOf("√")
                                                                                     ElseIf st1.Substring(i, 1) = "Æ" Then
                                                                                         g3.DrawString("+", fonttype1, Brushes.Black, mx1 + su1, yy - 14)
                                                                                         g3.DrawString("-", fonttype1, Brushes.Black, mx1 + su1, yy - 4)
@@ -846,6 +850,9 @@ jump1:
                                                                                         End If
                                                                                     End If
                                                                                 Next
+                                                                                If st1.IndexOf("√") >= 0 Then
+                                                                                    g3.DrawLine(pen1b, f1x + su1, yy - 11, f1x + su1 + 15 * f1c - 7, yy - 11)
+                                                                                End If
                                                                                 For i As Integer = 0 To st2.Length - 1
                                                                                     If st2.Substring(i, 1) >= "a" And st2.Substring(i, 1) <= "z" Then
                                                                                         g3.DrawString(st2.Substring(i, 1), fonttype3, Brushes.Black, xx + mx + 5 + 15 * i, 23 + yy - 12 - 5 + 2)
