@@ -92,6 +92,8 @@ Public Class Form11
         g8.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g8.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img8, xx - 10, yy - 13, 30, bai)
+        g8.Dispose()
+        img8.Dispose()
     End Sub
     ''' <summary>
     ''' Same as kakko, but draws on the question image g.
@@ -102,6 +104,8 @@ Public Class Form11
         g8.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g8.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img8, xx - 10, yy - 13, 30, bai)
+        g8.Dispose()
+        img8.Dispose()
     End Sub
     Public Sub gyou2(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
         Dim i As Integer
@@ -517,6 +521,8 @@ Public Class Form11
             ' through the text.
             st = st.Remove(0, 1)
         Next
+        g4.Dispose()
+        img4.Dispose()
     End Sub
     ''' <summary>
     ''' Same markup and wrapping rules as gyou2, but drawn on img3, the answer strip shown in
@@ -857,6 +863,8 @@ Public Class Form11
             End If
             st = st.Remove(0, 1)
         Next
+        g4.Dispose()
+        img4.Dispose()
     End Sub
     ''' <summary>
     ''' Resets both images and the per-problem arrays before a problem is drawn. Every mon routine

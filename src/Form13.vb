@@ -144,6 +144,8 @@ Public Class Form13
         kg2.FillRectangle(Brushes.White, 0, 0, 30, 60)
         kg2.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(kako2, xx - 10, yy - 13, 30, bai)
+        kg2.Dispose()
+        kako2.Dispose()
     End Sub
 
     ''' <summary>
@@ -156,6 +158,8 @@ Public Class Form13
         kg2.FillRectangle(Brushes.White, 0, 0, 30, 60)
         kg2.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(kako2, xx - 10, yy - 13, 30, bai)
+        kg2.Dispose()
+        kako2.Dispose()
     End Sub
 
     ''' <summary>
@@ -763,6 +767,8 @@ Public Class Form13
             End If
             st = st.Remove(0, 1)
         Next
+        kg.Dispose()
+        kako.Dispose()
     End Sub
     ''' <summary>
     ''' Copies canvas, the 610×908 screen image, not the full-size img used for printing. Passing

@@ -92,6 +92,8 @@ Public Class Form21
         g2.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g2.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img2, xx - 10, yy - 13, 30, bai)
+        g2.Dispose()
+        img2.Dispose()
     End Sub
 
     ''' <summary>
@@ -103,6 +105,8 @@ Public Class Form21
         g2.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g2.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img2, xx - 10, yy - 13, 30, bai)
+        g2.Dispose()
+        img2.Dispose()
     End Sub
 
     ''' <summary>
@@ -535,6 +539,8 @@ Public Class Form21
             End If
             st = st.Remove(0, 1)
         Next
+        g2.Dispose()
+        img2.Dispose()
     End Sub
 
     ''' <summary>
@@ -836,6 +842,8 @@ Public Class Form21
             End If
             st = st.Remove(0, 1)
         Next
+        g2.Dispose()
+        img2.Dispose()
     End Sub
 
     ''' <summary>

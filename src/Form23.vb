@@ -135,6 +135,8 @@ Public Class Form23
         g3.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g3.DrawString("{", fntc, Brushes.Black, 0, 0)
         Me.g3.DrawImage(img3, xx - 10, yy - 13, 30, bai)
+        g3.Dispose()
+        img3.Dispose()
     End Sub
     ''' <summary>
     ''' Does the same as kakko but draws onto the page image g.
@@ -145,6 +147,8 @@ Public Class Form23
         g3.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g3.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img3, xx - 10, yy - 13, 30, bai)
+        g3.Dispose()
+        img3.Dispose()
     End Sub
     ''' <summary>
     ''' Lays out one block of question text on the page image g, starting at (xx, yy), and wraps it
@@ -728,6 +732,8 @@ Public Class Form23
             End If
             st = st.Remove(0, 1)
         Next
+        g.Dispose()
+        img.Dispose()
 
     End Sub
 

@@ -137,6 +137,8 @@ Public Class form32
         gc.FillRectangle(Brushes.White, 0, 0, 30, 60)
         gc.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(tempBmp, xx - 10, yy - 13, 30, bai)
+        gc.Dispose()
+        tempBmp.Dispose()
     End Sub
     ''' <summary>
     ''' Same as kakko but draws onto the sheet graphics g.
@@ -147,6 +149,8 @@ Public Class form32
         gc.FillRectangle(Brushes.White, 0, 0, 30, 60)
         gc.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(tempBmp, xx - 10, yy - 13, 30, bai)
+        gc.Dispose()
+        tempBmp.Dispose()
     End Sub
     ''' <summary>
     ''' Lays out one problem string on the sheet starting at (xx, yy), one marker-driven step per
@@ -936,6 +940,8 @@ Public Class form32
             End If
             st = st.Remove(0, 1)
         Next
+        gc.Dispose()
+        tempBmp.Dispose()
     End Sub
 
     ''' <summary>

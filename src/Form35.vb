@@ -1135,6 +1135,8 @@ Public Class form35
             End If
             st = st.Remove(0, 1)
         Next
+        gh.Dispose()
+        pickako.Dispose()
 
     End Sub
 

@@ -469,6 +469,8 @@ Public Class Form51
             ' through the text.
             st = st.Remove(0, 1)
         Next
+        g4.Dispose()
+        img4.Dispose()
     End Sub
     ''' <summary>
     ''' Same markup and wrapping rules as gyou2, but drawn on img3, the answer strip shown in
@@ -809,6 +811,8 @@ Public Class Form51
             End If
             st = st.Remove(0, 1)
         Next
+        g4.Dispose()
+        img4.Dispose()
     End Sub
     ''' <summary>
     ''' Resets both images and the per-problem arrays before a problem is drawn. Every mon routine

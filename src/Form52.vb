@@ -144,6 +144,8 @@ Public Class Form52
         kg.FillRectangle(Brushes.White, 0, 0, 30, 60)
         kg.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(kimg, xx - 10, yy - 13, 30, bai)
+        kg.Dispose()
+        kimg.Dispose()
     End Sub
     ''' <summary>
     ''' Same as kakko but drawn onto the page through g. The local img3 and g3 hide the fields.
@@ -154,6 +156,8 @@ Public Class Form52
         g3.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g3.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img3, xx - 10, yy - 13, 30, bai)
+        g3.Dispose()
+        img3.Dispose()
     End Sub
     ''' <summary>
     ''' Draws a markup string onto the page bitmap through g, starting at (xx, yy) with a 40 px line
@@ -987,6 +991,8 @@ Public Class Form52
             End If
             st = st.Remove(0, 1)
         Next
+        kg.Dispose()
+        kimg.Dispose()
     End Sub
 
 

@@ -147,6 +147,8 @@ Public Class Form53
         g3w.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g3w.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img3w, xx - 10, yy - 13, 30, bai)
+        g3w.Dispose()
+        img3w.Dispose()
     End Sub
     ''' <summary>
     ''' Same as kakko but onto the full sheet g.
@@ -157,6 +159,8 @@ Public Class Form53
         g3w.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g3w.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img3w, xx - 10, yy - 13, 30, bai)
+        g3w.Dispose()
+        img3w.Dispose()
     End Sub
 
     ''' <summary>
@@ -575,6 +579,8 @@ Public Class Form53
             st = st.Remove(0, 1)
 
         Next
+        g3w.Dispose()
+        img3w.Dispose()
 
     End Sub
     ''' <summary>
@@ -919,6 +925,8 @@ Public Class Form53
             st = st.Remove(0, 1)
 
         Next
+        g3w.Dispose()
+        img3w.Dispose()
 
     End Sub
 

@@ -466,6 +466,8 @@ Public Class Form61
 
             st = st.Remove(0, 1)
         Next row
+        g1.Dispose()
+        img2.Dispose()
     End Sub
     ''' <summary>
     ''' Clears the picture and the problem arrays and picks the fonts. Every mon routine calls it

@@ -152,6 +152,8 @@ Public Class Form62
         g1.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g1.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img2, xx - 10, yy - 13, 30, bai)
+        g1.Dispose()
+        img2.Dispose()
     End Sub
     Sub gyou2(xx As Integer, yy As Integer, st As String, su As Integer)
         Dim jj1 As Integer

@@ -141,6 +141,8 @@ Public Class Form63
         g.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img, xx - 10, yy - 13, 30, bai)
+        g.Dispose()
+        img.Dispose()
     End Sub
     Public Sub gkakko(xx As Integer, yy As Integer, bai As Integer)
         Dim img As Bitmap = New Bitmap(30, 60)
@@ -149,6 +151,8 @@ Public Class Form63
         g.DrawString("{", fntc, Brushes.Black, 0, 0)
         ' Me.g is the sheet's Graphics; without Me, the local g of the tile would be used instead.
         Me.g.DrawImage(img, xx - 10, yy - 13, 30, bai)
+        g.Dispose()
+        img.Dispose()
     End Sub
     ''' <summary>
     ''' gyou2 lays out the marked-up text st on the sheet (g) from (xx, yy), wrapping rows by su.
@@ -939,6 +943,8 @@ Public Class Form63
             End If
             st = st.Remove(0, 1)
         Next
+        gc.Dispose()
+        imgc.Dispose()
     End Sub
     Private Sub PictureBox1_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseClick
 

@@ -156,6 +156,8 @@ As String
         g.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(bmp, xx - 10, yy - 13, 30, bai)
+        g.Dispose()
+        bmp.Dispose()
     End Sub
     ''' <summary>
     ''' Same as kakko but targets the main sheet g. The local is named gbmp so that g still refers
@@ -167,6 +169,8 @@ As String
         gbmp.FillRectangle(Brushes.White, 0, 0, 30, 60)
         gbmp.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(bmp, xx - 10, yy - 13, 30, bai)
+        gbmp.Dispose()
+        bmp.Dispose()
     End Sub
     ''' <summary>
     ''' Lays out a marked-up string on g from (xx, yy) and wraps by su. kk is the pen offset and
@@ -573,6 +577,8 @@ As String
             End If
             st = st.Remove(0, 1)
         Next
+        g4.Dispose()
+        bmp4.Dispose()
     End Sub
     ''' <summary>
     ''' Same layout as gyou2 but draws onto g3. The two must change together, since the token rules
@@ -932,6 +938,8 @@ As String
             End If
             st = st.Remove(0, 1)
         Next
+        g4.Dispose()
+        bmp4.Dispose()
     End Sub
     ''' <summary>
     ''' Copies the scaled canvas, not the full-size img. Passing True keeps the data on the

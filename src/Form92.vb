@@ -165,6 +165,8 @@ Public Class Form92
         g0.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g0.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img0, xx - 10, yy - 13, 30, bai)
+        g0.Dispose()
+        img0.Dispose()
 
     End Sub
     ''' <summary>
@@ -176,6 +178,8 @@ Public Class Form92
         g0.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g0.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img0, xx - 10, yy - 13, 30, bai)
+        g0.Dispose()
+        img0.Dispose()
 
     End Sub
     ''' <summary>
@@ -991,6 +995,8 @@ Public Class Form92
             st = st.Remove(0, 1)
 
         Next j
+        g0.Dispose()
+        img0.Dispose()
 
     End Sub
 

@@ -128,6 +128,8 @@ Public Class Form93
         g.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img, xx - 10, yy - 13, 30, bai)
+        g.Dispose()
+        img.Dispose()
     End Sub
     Public Sub gkakko(xx As Integer, yy As Integer, bai As Integer)
         ' The local bitmap graphics is named g1 so that the field g stays visible and receives the
@@ -137,6 +139,8 @@ Public Class Form93
         g1.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g1.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img, xx - 10, yy - 13, 30, bai)
+        g1.Dispose()
+        img.Dispose()
     End Sub
     ''' <summary>
     ''' This lays out one marked-up line of text on g, the 1300 by 1935 sheet. It wraps by su and
@@ -901,6 +905,8 @@ jump:
             End If
             st = st.Remove(0, 1)
         Next
+        gw.Dispose()
+        img.Dispose()
     End Sub
     Private Sub PictureBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseClick
         Dim result As DialogResult

@@ -476,6 +476,8 @@ Public Class form31
             ' above still sees the next character.
             st = st.Remove(0, 1)
         Next
+        gc.Dispose()
+        tempBmp.Dispose()
     End Sub
     ''' <summary>
     ''' Clears the picture and the problem arrays and picks the fonts. Every mon routine calls it

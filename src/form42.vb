@@ -147,6 +147,8 @@ Public Class form42
         g2.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g2.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img2, xx - 10, yy - 13, 30, bai)
+        g2.Dispose()
+        img2.Dispose()
 
     End Sub
     ''' <summary>
@@ -158,6 +160,8 @@ Public Class form42
         h.FillRectangle(Brushes.White, 0, 0, 30, 60)
         h.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(improw, xx - 10, yy - 13, 30, bai)
+        h.Dispose()
+        improw.Dispose()
 
     End Sub
 
@@ -818,6 +822,8 @@ Public Class form42
             End If
             st = st.Remove(0, 1)
         Next
+        gs.Dispose()
+        imgs.Dispose()
     End Sub
     Private Sub PictureBox1_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseClick
         Dim ret As DialogResult = MessageBox.Show("クリックボードにコピーしますか？", "", _

@@ -152,6 +152,8 @@ Public Class form43
 
         g5.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img5, xx - 10, yy - 13, 30, bai)
+        g5.Dispose()
+        img5.Dispose()
 
     End Sub
 
@@ -164,6 +166,8 @@ Public Class form43
         g5.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g5.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(img5, xx - 10, yy - 13, 30, bai)
+        g5.Dispose()
+        img5.Dispose()
     End Sub
 
     Public Sub gyou2(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
@@ -620,6 +624,8 @@ jump1:
             End If
             st = st.Remove(0, 1)
         Next
+        g5.Dispose()
+        img5.Dispose()
     End Sub
 
 
@@ -983,6 +989,8 @@ jump1:
             End If
             st = st.Remove(0, 1)
         Next
+        g5.Dispose()
+        img5.Dispose()
     End Sub
 
     ''' <summary>
