@@ -26,9 +26,8 @@ Public Class Form71
     Public miti(20) As Integer
     ''' <summary>
     ''' Only typed digits 0 to 9 and backspace reach the box; every other character, including a
-    ''' minus sign or a space, is dropped. The Integer.Parse calls in Button1_Click and
-    ''' Button3_Click rely on the boxes holding digits only. Text set by Button3, Button9 or other
-    ''' code does not pass through this handler.
+    ''' minus sign or a space, is dropped. Text set by Button3, Button9 or other code does not pass
+    ''' through this handler; Button1_Click and Button3_Click refuse text that is not a valid integer.
     ''' </summary>
     Private Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress, TextBox2.KeyPress, TextBox3.KeyPress, TextBox4.KeyPress, TextBox5.KeyPress, TextBox6.KeyPress
         ' 0～9と、バックスペースキー以外の場合は、イベントをキャンセルする
@@ -137,9 +136,11 @@ Public Class Form71
     ''' contents of boxes 2 to 6 are overwritten without a check.
     ''' </summary>
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        ' Empty text is caught before Integer.Parse, which cannot parse an empty string.
+        Dim v As Integer
+        ' Empty text is caught first. Text that is not a valid integer leaves v at 0 and is refused.
         If TextBox1.Text <> "" Then
-            If Integer.Parse(TextBox1.Text) >= 101 And Integer.Parse(TextBox1.Text) <= 107 Then
+            Integer.TryParse(TextBox1.Text, v)
+            If v >= 101 And v <= 107 Then
                 TextBox2.Text = (Integer.Parse(TextBox1.Text) + 1).ToString
                 TextBox3.Text = (Integer.Parse(TextBox1.Text) + 2).ToString
                 TextBox4.Text = (Integer.Parse(TextBox1.Text) + 3).ToString
@@ -147,7 +148,7 @@ Public Class Form71
                 TextBox6.Text = (Integer.Parse(TextBox1.Text) + 5).ToString
             Else
                 ' The second set follows the same rule. Example: 207 gives 208 to 212.
-                If Integer.Parse(TextBox1.Text) >= 201 And Integer.Parse(TextBox1.Text) <= 207 Then
+                If v >= 201 And v <= 207 Then
                     TextBox2.Text = (Integer.Parse(TextBox1.Text) + 1).ToString
                     TextBox3.Text = (Integer.Parse(TextBox1.Text) + 2).ToString
                     TextBox4.Text = (Integer.Parse(TextBox1.Text) + 3).ToString
@@ -180,6 +181,7 @@ Public Class Form71
     ''' slots keep their values from the last print.
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Dim v As Integer
         ' An empty box 1 shows the message and nothing else runs. No slot is touched and no form
         ' is reopened.
         If TextBox1.Text = "" Then
@@ -188,11 +190,11 @@ Public Class Form71
             MessageBox.Show("数値が入力されていません。" & vbCr & "101～112 or 201～212の数字を入力して下さい。")
         Else
             ' Accepted values are 101 to 112 and 201 to 212. The empty Then branch is the pass
-            ' case. Integer.Parse relies on the box being non-empty, as checked above, and holding
-            ' digits only.
-            If Integer.Parse(TextBox1.Text) >= 101 And Integer.Parse(TextBox1.Text) <= 112 Then
+            ' case. Text that is not a valid integer leaves v at 0 and so falls to Else.
+            Integer.TryParse(TextBox1.Text, v)
+            If v >= 101 And v <= 112 Then
             Else
-                If Integer.Parse(TextBox1.Text) >= 201 And Integer.Parse(TextBox1.Text) <= 212 Then
+                If v >= 201 And v <= 212 Then
                 Else
                     'ボタンの戻り値を取得する
                     Dim msgbox当サブルーチン As DialogResult =
@@ -205,8 +207,8 @@ Public Class Form71
             ' Box 1 needs no redraw loop, since no slot has been filled yet in this click. Numbers
             ' 101 to 112 call form31.mon1 to mon12, and 201 to 212 call Form61.mon1 to mon12; the
             ' last two digits pick the routine. Example: 107 calls form31.mon7 and 210 calls
-            ' Form61.mon10. The match is on the parsed value of the box, so leading zeros are ignored.
-            Select Case Integer.Parse(TextBox1.Text).ToString
+            ' Form61.mon10. The match is on the parsed value v, so leading zeros are ignored.
+            Select Case v.ToString()
                 Case "101"
                     ' The routine must run before the copy, because the copy reads the monst,
                     ' stkota, miti and mkota arrays that it leaves filled.
@@ -427,9 +429,10 @@ Public Class Form71
         Else
             ' Box 2 is checked against the same two ranges. It may be in a different set from box
             ' 1.
-            If Integer.Parse(TextBox2.Text) >= 101 And Integer.Parse(TextBox2.Text) <= 112 Then
+            Integer.TryParse(TextBox2.Text, v)
+            If v >= 101 And v <= 112 Then
             Else
-                If Integer.Parse(TextBox2.Text) >= 201 And Integer.Parse(TextBox2.Text) <= 212 Then
+                If v >= 201 And v <= 212 Then
                 Else
                     'ボタンの戻り値を取得する
                     Dim msgbox当サブルーチン As DialogResult =
@@ -445,7 +448,7 @@ Public Class Form71
             ' text but different stkota or miti values count as a repeat. The loop ends only when
             ' a call to the chosen mon routine leaves a monst(1) that is not yet kept.
             Do
-                Select Case Integer.Parse(TextBox2.Text).ToString
+                Select Case v.ToString()
                     Case "101"
                         form31.mon1()
                         For i As Integer = 1 To 20
@@ -654,9 +657,10 @@ Public Class Form71
                 Dim msgbox当サブルーチン As DialogResult =
                 MessageBox.Show("数値が入力されていません。" & vbCr & "101～112 or 201～212の数字を入力して下さい。")
             Else
-                If Integer.Parse(TextBox3.Text) >= 101 And Integer.Parse(TextBox3.Text) <= 112 Then
+                Integer.TryParse(TextBox3.Text, v)
+                If v >= 101 And v <= 112 Then
                 Else
-                    If Integer.Parse(TextBox3.Text) >= 201 And Integer.Parse(TextBox3.Text) <= 212 Then
+                    If v >= 201 And v <= 212 Then
                     Else
                         'ボタンの戻り値を取得する
                         Dim msgbox当サブルーチン As DialogResult =
@@ -671,7 +675,7 @@ Public Class Form71
                 ' the next box is read. A box from the other set is compared by text in the same
                 ' way.
                 Do
-                    Select Case Integer.Parse(TextBox3.Text).ToString
+                    Select Case v.ToString()
                         Case "101"
                             form31.mon1()
                             For i As Integer = 1 To 20
@@ -880,9 +884,10 @@ Public Class Form71
                     Dim msgbox当サブルーチン As DialogResult =
                     MessageBox.Show("数値が入力されていません。" & vbCr & "101～112 or 201～212の数字を入力して下さい。")
                 Else
-                    If Integer.Parse(TextBox4.Text) >= 101 And Integer.Parse(TextBox4.Text) <= 112 Then
+                    Integer.TryParse(TextBox4.Text, v)
+                    If v >= 101 And v <= 112 Then
                     Else
-                        If Integer.Parse(TextBox4.Text) >= 201 And Integer.Parse(TextBox4.Text) <= 212 Then
+                        If v >= 201 And v <= 212 Then
                         Else
                             'ボタンの戻り値を取得する
                             Dim msgbox当サブルーチン As DialogResult =
@@ -897,7 +902,7 @@ Public Class Form71
                     ' boxes 1 to 4, the fourth draw must differ from the three texts already drawn
                     ' for 101.
                     Do
-                        Select Case Integer.Parse(TextBox4.Text).ToString
+                        Select Case v.ToString()
                             Case "101"
                                 form31.mon1()
                                 For i As Integer = 1 To 20
@@ -1107,9 +1112,10 @@ Public Class Form71
                         MessageBox.Show("数値が入力されていません。" & vbCr & "101～112 or 201～212の数字を入力して下さい。")
 
                     Else
-                        If Integer.Parse(TextBox5.Text) >= 101 And Integer.Parse(TextBox5.Text) <= 112 Then
+                        Integer.TryParse(TextBox5.Text, v)
+                        If v >= 101 And v <= 112 Then
                         Else
-                            If Integer.Parse(TextBox5.Text) >= 201 And Integer.Parse(TextBox5.Text) <= 212 Then
+                            If v >= 201 And v <= 212 Then
                             Else
                                 'ボタンの戻り値を取得する
                                 Dim msgbox当サブルーチン As DialogResult =
@@ -1122,7 +1128,7 @@ Public Class Form71
                         ' Redraw until the text differs from slots 1, 11, 21 and 31. Each added
                         ' box adds one more text that a draw must avoid.
                         Do
-                            Select Case Integer.Parse(TextBox5.Text).ToString
+                            Select Case v.ToString()
                                 Case "101"
                                     form31.mon1()
                                     For i As Integer = 1 To 20
@@ -1332,9 +1338,10 @@ Public Class Form71
                             Dim msgbox当サブルーチン As DialogResult =
                             MessageBox.Show("数値が入力されていません。" & vbCr & "101～112 or 201～212の数字を入力して下さい。")
                         Else
-                            If Integer.Parse(TextBox6.Text) >= 101 And Integer.Parse(TextBox6.Text) <= 112 Then
+                            Integer.TryParse(TextBox6.Text, v)
+                            If v >= 101 And v <= 112 Then
                             Else
-                                If Integer.Parse(TextBox6.Text) >= 201 And Integer.Parse(TextBox6.Text) <= 212 Then
+                                If v >= 201 And v <= 212 Then
                                 Else
                                     'ボタンの戻り値を取得する
                                     Dim msgbox当サブルーチン As DialogResult =
@@ -1347,7 +1354,7 @@ Public Class Form71
                             ' Redraw until the text differs from all five slots already kept: 1,
                             ' 11, 21, 31 and 41.
                             Do
-                                Select Case Integer.Parse(TextBox6.Text).ToString
+                                Select Case v.ToString()
                                     Case "101"
                                         form31.mon1()
                                         For i As Integer = 1 To 20

@@ -129,8 +129,9 @@ Public Class Form91
     ''' </summary>
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         If TextBox1.Text <> "" Then
-            ' 問1 is parsed again for each comparison and each sum. The text must hold digits for
-            ' Integer.Parse.
+            ' 問1 is parsed again for each comparison and each sum, after NormalizeNum has made it a
+            ' plain number, or "0" when it is not a valid integer.
+            TextBox1.Text = NormalizeNum(TextBox1.Text)
             If Integer.Parse(TextBox1.Text) >= 101 And Integer.Parse(TextBox1.Text) <= 107 Then
                 TextBox2.Text = (Integer.Parse(TextBox1.Text) + 1).ToString
                 TextBox3.Text = (Integer.Parse(TextBox1.Text) + 2).ToString
