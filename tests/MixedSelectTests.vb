@@ -56,7 +56,17 @@ Public Class MixedSelectTests
         Assert.Equal(zqMain.stkota(1), f.monstkota(61))
     End Sub
 
-    <Theory, InlineData(1, "113"), InlineData(2, "200"), InlineData(3, ""), InlineData(4, "301"), InlineData(5, "413"), InlineData(5, "")>
+    <Fact>
+    Public Sub NumbersWithALeadingZeroLoadThoseNumbers()
+        Dim f = Select5("0112", "201", "202", "203", "0412")
+        f.Button1.PerformClick()
+        Assert.False(String.IsNullOrEmpty(f.mondai(1)))
+        Assert.Equal(App.Forms.form31.monst(1), f.mondai(1))
+        App.Forms.Form51.mon12()
+        Assert.Equal(App.Forms.Form51.stkota(1), f.monstkota(61))
+    End Sub
+
+    <Theory, InlineData(1, "113"), InlineData(2, "200"), InlineData(3, ""), InlineData(4, "301"), InlineData(5, "413"), InlineData(5, ""), InlineData(2, "99999999999")>
     Public Sub AnEmptyOrOutOfRangeBoxGivesAMessageAndNoSheet(box As Integer, number As String)
         Dim f = Select5("101", "102", "103", "201", "202")
         Dim t = CType(Ctl(f, "TextBox" & box), TextBox)

@@ -99,6 +99,14 @@ Public Class SQSelectTests
     End Sub
 
     <Fact>
+    Public Sub ANumberWithALeadingZeroDrawsThatNumber()
+        Dim f = Select6("0112", "201", "202", "203", "204", "205")
+        f.Button1.PerformClick()
+        Assert.False(String.IsNullOrEmpty(f.mondai(1)))
+        Assert.Equal(App.Forms.form31.monst(1), f.mondai(1))
+    End Sub
+
+    <Fact>
     Public Sub OneOnFillsTheNextNumbersAndClearEmptiesTheBoxes()
         Dim f = Select6("207", "", "", "", "", "")
         f.Button3.PerformClick()
@@ -134,7 +142,7 @@ Public Class SQSelectTests
     <Fact>
     Public Sub AnEmptyOrOutOfRangeBoxGivesOneMessageAndNoSheet()
         For k = 0 To 5
-            For Each bad In {"", "100", "113", "200", "213"}
+            For Each bad In {"", "100", "113", "200", "213", "99999999999"}
                 Dim numbers = {"101", "112", "201", "212", "106", "206"}
                 numbers(k) = bad
                 Dim f = Select6(numbers)

@@ -32,7 +32,7 @@ Public Class ZQSelectTests
         Assert.True(Ink(App.Forms.Form82, "PictureBox1") > 0)
     End Sub
 
-    <Theory, InlineData("101"), InlineData("212"), InlineData("301"), InlineData("412")>
+    <Theory, InlineData("101"), InlineData("212"), InlineData("301"), InlineData("412"), InlineData("0412")>
     Public Sub EachSetsFirstAndLastNumberLoadThatProblem(number As String)
         Dim f = Select3(number, number, number)
         f.Button1.PerformClick()
@@ -81,9 +81,11 @@ Public Class ZQSelectTests
     Public Sub AnEmptyOrOutOfRangeBoxGivesAMessage()
         Dim f = Select3("", "202", "303")
         Assert.Equal(1, Messages(Sub() f.Button1.PerformClick()))
-        f.TextBox1.Text = "113"
-        Assert.Equal(1, Messages(Sub() f.Button1.PerformClick()))
-        Assert.Equal("", f.TextBox1.Text)
+        For Each bad In {"113", "99999999999"}
+            f.TextBox1.Text = bad
+            Assert.Equal(1, Messages(Sub() f.Button1.PerformClick()))
+            Assert.Equal("", f.TextBox1.Text)
+        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
