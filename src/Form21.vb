@@ -1369,7 +1369,7 @@ Public Class Form21
         Call gyou2(20, 360, shou(8), 44)
 
         miti(1) = 0
-        miti(2) = 100
+        miti(2) = 120
         miti(3) = 160
         miti(4) = 200
         miti(5) = 240

@@ -88,7 +88,8 @@ Public Class ZQTests
 
     ' In every ZQ set, blanks (k) in the lines, the answers mkota(k) and the count the question
     ' states agree; every line has its full-proof twin and a y below the last; every answer a
-    ' place on the strip; no two plain statements alike.
+    ' place on the strip; no two plain statements alike; each line's y leaves room for the 40 px
+    ' lines that the line above wraps to.
     <Theory, InlineData(1), InlineData(2), InlineData(3), InlineData(4)>
     Public Sub EachProblemsBlanksAnswersAndLinesAgree(set_ As Integer)
         Dim f As Object = {App.Forms.Form11, App.Forms.Form21, App.Forms.form41, App.Forms.Form51}(set_ - 1)
@@ -113,6 +114,15 @@ Public Class ZQTests
             Assert.Equal(answers.Count, CInt(stated.Groups(1).Value & stated.Groups(2).Value))
             Assert.True(answers.All(Function(k) k <= 12 And f.itist(k) < 3000), "problem " & i)
             If f.monst(20) <> "" Then Assert.True(plain.Add(f.monst(20)), "problem " & i)
+            Dim st = CType(f.monst.Clone(), String()), y = CType(f.miti.Clone(), Integer())
+            Dim rows = Enumerable.Range(1, 19).Where(Function(l) st(l) <> "").ToList()
+            For n = 0 To rows.Count - 2
+                f.syoki()
+                f.gyou2(20, 0, st(rows(n)), 45)
+                Dim b As New Bitmap(CType(Ctl(f, "PictureBox1"), PictureBox).Image)
+                Dim bottom = Enumerable.Range(0, 200).Last(Function(r) Enumerable.Range(0, b.Width \ 2).Any(Function(x) b.GetPixel(2 * x, r).GetBrightness() < 0.5))
+                Assert.True(y(rows(n + 1)) - y(rows(n)) >= 40 * ((bottom + 20) \ 40), "problem " & i & " line " & rows(n))
+            Next
         Next
     End Sub
 
